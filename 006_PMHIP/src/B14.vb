@@ -1,0 +1,20 @@
+''' <summary>
+''' Same layout as B13. Flags default to False and integers to 0.
+''' </summary>
+Public Class B14
+#Region "フィールド"
+    Public Result As Integer
+    Public Check1 As Integer '著しい劣化、損傷の有無
+    Public Check1_a_E As Boolean
+    Public Check1_a_W As Boolean
+    Public Check1_a_S As Boolean
+    Public Check1_a_N As Boolean
+    Public Check2 As Integer
+    Public Check2_a_E As Boolean
+    Public Check2_a_W As Boolean
+    Public Check2_a_S As Boolean
+    Public Check2_a_N As Boolean
+    Public Photos As New List(Of Photo)
+    Public Bikou As String
+#End Region
+End Class
