@@ -1,6 +1,6 @@
 Public Class cldTypeA15
     Public Sub New()
-        MyBase.New(clsConst.InputType.B, "【２１】 調査時の状況")
+        MyBase.New(clsConst.InputType.A, "【１５】 調査時の状況")
         ' この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
 
