@@ -9,6 +9,9 @@ Public Class FrmMain
     Friend lblTatemonoName As New Label With {.Text = "建物名称", .Location = New Point(12, 44), .AutoSize = True}
     Friend WithEvents txtTatemonoName As New TextBox With {.Location = New Point(80, 40), .Width = 300}
     Friend WithEvents cmbBui As New ComboBox With {.Location = New Point(12, 72), .Width = 560, .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents btnPhotos As New Button With {.Text = "写真台帳", .Location = New Point(400, 38), .Size = New Size(100, 26)}
+    Friend WithEvents btnReport As New Button With {.Text = "報告書作成", .Location = New Point(506, 38), .Size = New Size(100, 26)}
+    Friend WithEvents btnPreview As New Button With {.Text = "プレビュー", .Location = New Point(612, 38), .Size = New Size(100, 26)}
     Friend pnlScreen As New Panel With {.Location = New Point(0, 104), .Size = New Size(820, 540), .AutoScroll = True}
 
     Private _Type As clsConst.InputType
@@ -18,7 +21,7 @@ Public Class FrmMain
     Public Sub New()
         Me.Text = "PM-HIP"
         Me.ClientSize = New Size(820, 644)
-        Me.Controls.AddRange(New Control() {rdoTypeA, rdoTypeB, lblTatemonoName, txtTatemonoName, cmbBui, pnlScreen})
+        Me.Controls.AddRange(New Control() {rdoTypeA, rdoTypeB, lblTatemonoName, txtTatemonoName, cmbBui, btnPhotos, btnReport, btnPreview, pnlScreen})
     End Sub
 
     Public ReadOnly Property Data As Inspection
