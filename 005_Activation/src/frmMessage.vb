@@ -26,7 +26,7 @@ Public Class frmMessage
         Me.btnOK.Size = New System.Drawing.Size(96, 24)
         Me.btnOK.Text = "OK"
         Me.ClientSize = New System.Drawing.Size(392, 100)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblMessage, Me.btnActivation, Me.btnOK})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnOK, Me.btnActivation, Me.lblMessage})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
