@@ -156,7 +156,7 @@ namespace JalvoRia.Xls
 						return colWidth;
 					else if (offset == (int)BIFFRECORDTYPE.INDEX)
 					{
-						no = XlsBitConverter.ToInt32(xlsBookData.baseXlsStorage.buffer,len-4);
+						no = XlsBitConverter.ToInt32(xlsBookData.baseXlsStorage.buffer, 12);
 						break;
 					}
 					else if (offset == (int)BIFFRECORDTYPE.STANDARDWIDTH)
