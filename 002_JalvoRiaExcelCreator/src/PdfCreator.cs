@@ -497,7 +497,7 @@ namespace JalvoRia.ExcelCreator
             }
 
             // The delete flag is passed through, but SavePDF does not read it.
-            return SavePDF(fileStream, false);
+            using (fileStream) return SavePDF(fileStream, false);
         }
 
         //Pdfファイルの保存
@@ -518,7 +518,7 @@ namespace JalvoRia.ExcelCreator
                 return ErrorNo.CreatePdfFailed;
             }
 
-            return SavePDF(fileStream, delete);
+            using (fileStream) return SavePDF(fileStream, delete);
         }
 
         //Pdfファイルの保存
@@ -645,7 +645,7 @@ namespace JalvoRia.ExcelCreator
         {
             // The document is closed right after the sheets are read, so the source file is no
             // longer needed once this returns.
-            int sheetCount = document.SetViewData(excelFileName);
+            int sheetCount = xlsCore != null ? document.SetViewData(xlsCore.Book) : xlsxCore != null ? document.SetViewData(xlsxCore.Book) : document.SetViewData(excelFileName);
             document.Close();
 
             if (sheetCount == 0)

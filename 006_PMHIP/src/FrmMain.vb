@@ -17,6 +17,8 @@ Public Class FrmMain
     Private _Type As clsConst.InputType
     Private _Data As New Inspection
     Private _tgFrmList As New Dictionary(Of String, Form)
+    '報告書作成で書いた報告書ファイル
+    Friend ReportFile As String
 
     Public Sub New()
         Me.Text = "PM-HIP"
@@ -84,6 +86,59 @@ Public Class FrmMain
         For Each m As Form In _tgFrmList.Values
             m.Visible = (m Is _tgFrmList(Bui))
         Next
+    End Sub
+
+    '写真台帳: 入力画面を保存してから、表示中の部位の写真台帳を開く
+    Private Sub btnPhotos_Click(sender As Object, e As EventArgs) Handles btnPhotos.Click
+        SaveAll()
+        Dim frm As New FrmPhotos
+        frm.Type = _Type
+        frm.Data = _Data
+        frm.Bui = Bui
+        frm.Insp = 0
+        frm.Path = New clsConfig().Load.FolderInfo.SaveFolder & "\SAVE\" & Trim(_Data.Info.TatemonoName)
+        frm.tgFrmList = _tgFrmList
+        frm.ShowDialog(Me)
+    End Sub
+
+    '報告書作成(タイプBのみ): テンプレートから <SaveFolder>\SAVE\<建物名称>\<建物名称>.xlsx を作る
+    Private Sub btnReport_Click(sender As Object, e As EventArgs) Handles btnReport.Click
+        If _Type <> clsConst.InputType.B Then
+            MsgBox("報告書はタイプB(共同住宅)のみ作成できます。")
+            Return
+        End If
+        SaveAll()
+        Dim folder As String = New clsConfig().Load.FolderInfo.SaveFolder & "\SAVE\" & Trim(_Data.Info.TatemonoName) & "\"
+        IO.Directory.CreateDirectory(folder)
+        Dim file As String = folder & Trim(_Data.Info.TatemonoName) & ".xlsx"
+        Dim creator As New JalvoRia.ExcelCreator.Creator
+        creator.OpenBook(file, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Template", "TypeB.xlsx"))
+        Dim ok As Boolean = New clsExcelTypeB(creator, file, _Data).Create()
+        creator.CloseBook(True)
+        ReportFile = file
+        MsgBox(If(ok, "報告書を作成しました。", "報告書の作成中にエラーがありました。") & vbCrLf & file)
+    End Sub
+
+    'プレビュー: 報告書作成で書いた報告書を PDF にしてプレビュー画面に表示する
+    Private Sub btnPreview_Click(sender As Object, e As EventArgs) Handles btnPreview.Click
+        If String.IsNullOrEmpty(ReportFile) Then
+            MsgBox("先に報告書を作成してください。")
+            Return
+        End If
+        Dim pdf As String = IO.Path.ChangeExtension(ReportFile, ".pdf")
+        Dim creator As New JalvoRia.ExcelCreator.Creator
+        creator.OpenBook(ReportFile, ReportFile)
+        creator.PdfOption.Title = IO.Path.GetFileNameWithoutExtension(ReportFile)
+        creator.PdfOption.Quality = 150
+        Dim result As JalvoRia.ExcelCreator.ErrorNo = creator.SavePdf(pdf)
+        creator.CloseBook(False)
+        If result <> JalvoRia.ExcelCreator.ErrorNo.Normal Then
+            MsgBox("PDF を作成できませんでした。")
+            Return
+        End If
+        Dim frm As New FrmPreview
+        frm.pdf_file = pdf
+        frm.ShowDialog(Me)
     End Sub
 
     Private Sub txtTatemonoName_TextChanged(sender As Object, e As EventArgs) Handles txtTatemonoName.TextChanged

@@ -1,11 +1,6 @@
 Partial Public Class FrmPhotos
     Inherits System.Windows.Forms.Form
 
-    Public Property [Type]
-    Public Property Bui
-    Public Property Insp
-    Public Property Path
-
     '入力タイプ別のデータクラスと完了状態クラス
 
 #Region " データ登録メソッド (デバッグ用) "
@@ -201,8 +196,10 @@ Partial Public Class FrmPhotos
         Dim selBui As String
         ' Assumes a part is selected. SelectedIndex -1 makes Items() throw.
         selBui = cmbSelBui.Items(cmbSelBui.SelectedIndex).ToString
+        Bui = selBui
 
         '部位が切り替わると部位№が最初に戻る
+        Insp = 0
         CreateSelInsp()
 
 
@@ -280,7 +277,7 @@ Partial Public Class FrmPhotos
                 GrdvPhoto.Rows(Index).Cells(eCol.NaiGai).Value = rir.NaiGai
                 ' GetLastWriteTime does not throw for a missing file. It returns the earliest file
                 ' time instead, so a lost photo still gets a row.
-                GrdvPhoto.Rows(Index).Cells(eCol.Photo).Value = System.IO.File.GetLastWriteTime(FilePath)
+                GrdvPhoto.Rows(Index).Cells(eCol.FileDateTime).Value = System.IO.File.GetLastWriteTime(FilePath)
 
                 ' Rows outside the filter are hidden, not skipped, so setPhotos still writes them
                 ' back.

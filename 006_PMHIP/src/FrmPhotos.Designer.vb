@@ -74,6 +74,7 @@ Partial Class FrmPhotos
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.GrdvPhoto.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.GrdvPhoto.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.GrdvPhoto.ContextMenuStrip = Me.ContextMenuGrdvPhoto
         Me.GrdvPhoto.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Key_Bui, Me.Key_Insp, Me.isSelect, Me.Image, Me.DataComment, Me.InputComment, Me.ファイル名, Me.Check, Me.CheckState, Me.Check_e, Me.Check_w, Me.Check_s, Me.Check_n, Me.Check_1, Me.Check_2, Me.Check_3, Me.Check_4, Me.Check_5, Me.NaiGai, Me.FileDateTime})
         Me.GrdvPhoto.Location = New System.Drawing.Point(80, 56)
         Me.GrdvPhoto.Name = "GrdvPhoto"

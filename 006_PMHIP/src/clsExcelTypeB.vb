@@ -3571,7 +3571,7 @@ Public Class clsExcelTypeB
                         ' that thumbnail, not the original file, is what gets embedded. The path
                         ' passed in is the trimmed building-name folder plus the stored file name.
                         _thumb = PhotoWeightSaving(PhotoFolder & _photo.FileName)
-                        Dim _buPicture As New System.Drawing.Bitmap(_thumb)
+                        Dim _buPicture As New System.Drawing.Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(_thumb)))
                         ' Chooses the drawn width. The photo is first scaled to width 96, and if
                         ' that makes it taller than 72 it is drawn 71 wide instead. A 4000 × 3000
                         ' photo gives 3000 × 96 / 4000 = 72, which is not above 72, so the width
@@ -3660,7 +3660,7 @@ Public Class clsExcelTypeB
             Response = String.Empty
             Return Response
         Else
-            bmp = New System.Drawing.Bitmap(pPath)
+            bmp = New System.Drawing.Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(pPath)))
             bmpdir = System.IO.Path.GetDirectoryName(pPath)
             bmpname = System.IO.Path.GetFileName(pPath)
         End If
@@ -3695,7 +3695,9 @@ Public Class clsExcelTypeB
         'JPEGで保存する
         Response = bmpdir & "\thum_" & bmpname
         ' Writes the thumbnail, replacing a thum_ file of the same name left from an earlier run.
-        bmp.Save(Response, jinfo, parms)
+        Using fs As New IO.FileStream(Response, IO.FileMode.Create)
+            bmp.Save(fs, jinfo, parms)
+        End Using
 
         Return Response
     End Function

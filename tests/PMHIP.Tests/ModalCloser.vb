@@ -17,7 +17,9 @@ Public Class ModalCloser
     Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If _keep.Contains(f) OrElse Not f.Modal Then Continue For
-            Closed.Add(f.Text & ":" & String.Join("|", AllText(f)))
+            ' Mono's MessageBox paints its text instead of holding it in a control.
+            Dim msg = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Closed.Add(f.Text & ":" & String.Join("|", AllText(f)) & If(msg Is Nothing, "", "|" & CStr(msg.GetValue(f))))
             f.Close()
         Next
     End Sub

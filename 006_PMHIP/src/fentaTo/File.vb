@@ -19,10 +19,10 @@ Public Class File
     Public Const CopyFailExists = 1
     Public Const CopyNewer = &H10
     Private Const FILE_ATTRIBUTE_DIRECTORY As UInteger = &H10UI
-    Protected Declare Unicode Function FentaToCopyFile Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToCopyFile" (ByVal src As String, ByVal dst As String, ByVal fail_exists As Integer) As Boolean
-    Protected Declare Unicode Function FentaToMoveFile Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToMoveFile" (ByVal src As String, ByVal dst As String) As Boolean
-    Protected Declare Unicode Function FentaToDeleteFile Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToDeleteFile" (ByVal path_name As String) As Boolean
-    Protected Declare Unicode Function FentaToGetStatus Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToGetStatus" (ByVal path_name As String, ByRef find_data As WIN32_FIND_DATA) As Boolean
+    Protected Declare Unicode Function FentaToCopyFile Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToCopyFile" (<MarshalAs(UnmanagedType.LPWStr)> ByVal src As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal dst As String, ByVal fail_exists As Integer) As Boolean
+    Protected Declare Unicode Function FentaToMoveFile Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToMoveFile" (<MarshalAs(UnmanagedType.LPWStr)> ByVal src As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal dst As String) As Boolean
+    Protected Declare Unicode Function FentaToDeleteFile Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToDeleteFile" (<MarshalAs(UnmanagedType.LPWStr)> ByVal path_name As String) As Boolean
+    Protected Declare Unicode Function FentaToGetStatus Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToGetStatus" (<MarshalAs(UnmanagedType.LPWStr)> ByVal path_name As String, ByRef find_data As WIN32_FIND_DATA) As Boolean
     Private Const timeCreation As Integer = 0
     Private Const timeLastWrite As Integer = 1
     Private Const timeLastAccess As Integer = 2

@@ -18,7 +18,7 @@ Public Class OpenFileDialog
     '
     ' Methods
     '
-    Protected Declare Unicode Function FentaToOpenDialog Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToOpenDialog" (ByVal wnd As IntPtr, ByVal title As String, ByVal folder As String, ByVal name As String, ByVal filter As String, ByVal index As Integer, ByVal ext As String, ByVal filename As StringBuilder, ByVal length As UInteger, ByVal flag As UInteger) As Integer
+    Protected Declare Unicode Function FentaToOpenDialog Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToOpenDialog" (ByVal wnd As IntPtr, <MarshalAs(UnmanagedType.LPWStr)> ByVal title As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal folder As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal name As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal filter As String, ByVal index As Integer, <MarshalAs(UnmanagedType.LPWStr)> ByVal ext As String, ByVal filename As StringBuilder, ByVal length As UInteger, ByVal flag As UInteger) As Integer
     Protected Declare Unicode Function FentaToOpenDialogNext Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToOpenDialogNext" (ByVal handle As Integer, ByVal filename As StringBuilder, ByVal length As UInteger) As Boolean
     Protected Declare Unicode Function FentaToOpenDialogClose Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToOpenDialogClose" (ByVal handle As Integer) As Boolean
     Sub New()

@@ -15,7 +15,7 @@ Public Class SaveFileDialog
     '
     ' Imports
     '
-    Protected Declare Unicode Function FentaToSaveDialog Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToSaveDialog" (ByVal wnd As IntPtr, ByVal title As String, ByVal folder As String, ByVal name As String, ByVal filter As String, ByVal filter_index As Integer, ByVal ext As String, ByVal filename As StringBuilder, ByVal length As Integer, ByVal flag As UInteger) As Boolean
+    Protected Declare Unicode Function FentaToSaveDialog Lib "Plugins\x64\fentaToUtil.DLL" Alias "FentaToSaveDialog" (ByVal wnd As IntPtr, <MarshalAs(UnmanagedType.LPWStr)> ByVal title As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal folder As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal name As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal filter As String, ByVal filter_index As Integer, <MarshalAs(UnmanagedType.LPWStr)> ByVal ext As String, ByVal filename As StringBuilder, ByVal length As Integer, ByVal flag As UInteger) As Boolean
 
     '
     ' Methods
