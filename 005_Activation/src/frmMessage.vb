@@ -20,12 +20,12 @@ Public Class frmMessage
         Me.lblMessage.Location = New System.Drawing.Point(16, 16)
         Me.lblMessage.Size = New System.Drawing.Size(360, 40)
         Me.btnActivation.Location = New System.Drawing.Point(96, 64)
-        Me.btnActivation.Size = New System.Drawing.Size(176, 24)
+        Me.btnActivation.Size = New System.Drawing.Size(176, 28)
         Me.btnActivation.Text = "ライセンスキーを入力する"
         Me.btnOK.Location = New System.Drawing.Point(280, 64)
-        Me.btnOK.Size = New System.Drawing.Size(96, 24)
+        Me.btnOK.Size = New System.Drawing.Size(96, 28)
         Me.btnOK.Text = "OK"
-        Me.ClientSize = New System.Drawing.Size(392, 100)
+        Me.ClientSize = New System.Drawing.Size(392, 104)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnOK, Me.btnActivation, Me.lblMessage})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
