@@ -114,11 +114,16 @@ namespace JalvoRia.ExcelCreator
             {
                 lastCol = Math.Max(lastCol, row.LastCellNum - 1);
             }
+            //結合セル: 各セルから属する結合範囲へ
+            Dictionary<long, Rectangle> merged = new Dictionary<long, Rectangle>();
             for (int i = 0; i < sheet.NumMergedRegions; i++)
             {
                 CellRangeAddress m = sheet.GetMergedRegion(i);
                 lastRow = Math.Max(lastRow, m.LastRow);
                 lastCol = Math.Max(lastCol, m.LastColumn);
+                for (int r = m.FirstRow; r <= m.LastRow; r++)
+                    for (int c = m.FirstColumn; c <= m.LastColumn; c++)
+                        merged[(long)r << 16 | (uint)c] = new Rectangle(m.FirstColumn, m.FirstRow, m.LastColumn - m.FirstColumn + 1, m.LastRow - m.FirstRow + 1);
             }
             List<IPicture> pictures = GetPictures(sheet);
             foreach (IPicture picture in pictures)
@@ -166,14 +171,6 @@ namespace JalvoRia.ExcelCreator
             data.Scale = setup.Scale > 0 ? setup.Scale : 100;
 
             //セル: 表示される文字列、書式、罫線、塗りつぶし
-            Dictionary<long, Rectangle> merged = new Dictionary<long, Rectangle>();
-            for (int i = 0; i < sheet.NumMergedRegions; i++)
-            {
-                CellRangeAddress m = sheet.GetMergedRegion(i);
-                for (int r = m.FirstRow; r <= m.LastRow; r++)
-                    for (int c = m.FirstColumn; c <= m.LastColumn; c++)
-                        merged[(long)r << 16 | (uint)c] = new Rectangle(m.FirstColumn, m.FirstRow, m.LastColumn - m.FirstColumn + 1, m.LastRow - m.FirstRow + 1);
-            }
             DataFormatter formatter = new DataFormatter();
             IFormulaEvaluator evaluator = book.GetCreationHelper().CreateFormulaEvaluator();
             foreach (IRow row in EnumRows(sheet, data.FirstRow, data.LastRow))

@@ -96,10 +96,15 @@ Public Class FrmMain
         frm.Data = _Data
         frm.Bui = Bui
         frm.Insp = 0
-        frm.Path = New clsConfig().Load.FolderInfo.SaveFolder & "\SAVE\" & Trim(_Data.Info.TatemonoName)
+        frm.Path = BuildingFolder()
         frm.tgFrmList = _tgFrmList
         frm.ShowDialog(Me)
     End Sub
+
+    '建物のフォルダ <SaveFolder>\SAVE\<建物名称> (写真と報告書を置く)
+    Private Function BuildingFolder() As String
+        Return New clsConfig().Load.FolderInfo.SaveFolder & "\SAVE\" & Trim(_Data.Info.TatemonoName)
+    End Function
 
     '報告書作成(タイプBのみ): テンプレートから <SaveFolder>\SAVE\<建物名称>\<建物名称>.xlsx を作る
     Private Sub btnReport_Click(sender As Object, e As EventArgs) Handles btnReport.Click
@@ -108,7 +113,7 @@ Public Class FrmMain
             Return
         End If
         SaveAll()
-        Dim folder As String = New clsConfig().Load.FolderInfo.SaveFolder & "\SAVE\" & Trim(_Data.Info.TatemonoName) & "\"
+        Dim folder As String = BuildingFolder() & "\"
         IO.Directory.CreateDirectory(folder)
         Dim file As String = folder & Trim(_Data.Info.TatemonoName) & ".xlsx"
         Dim creator As New JalvoRia.ExcelCreator.Creator
