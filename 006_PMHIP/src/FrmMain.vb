@@ -112,6 +112,10 @@ Public Class FrmMain
             MsgBox("報告書はタイプB(共同住宅)のみ作成できます。")
             Return
         End If
+        If Trim(_Data.Info.TatemonoName) = "" Then
+            MsgBox("建物名称を入力してください。")
+            Return
+        End If
         SaveAll()
         Dim folder As String = BuildingFolder() & "\"
         IO.Directory.CreateDirectory(folder)

@@ -212,7 +212,7 @@ Partial Public Class FrmPhotos
             If Not pRootFolder = String.Empty AndAlso IO.Directory.Exists(pRootFolder) Then
                 .InitialDirectory = pRootFolder
             Else
-                .InitialDirectory = Environment.SpecialFolder.Desktop
+                .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
             End If
             .Multiselect = pMulti
 
@@ -335,7 +335,7 @@ Partial Public Class FrmPhotos
             SelectedCellToSlectedRow(GrdvPhoto)
 
         Catch ex As Exception
-            MessageBox.Show(Me, ex.Message, btnMoveUp.Text)
+            MessageBox.Show(Me, ex.Message, btnMoveDown.Text)
             Exit Sub
 
         End Try
@@ -344,7 +344,7 @@ Partial Public Class FrmPhotos
         For Each drv As DataGridViewRow In GrdvPhoto.SelectedRows
             ' If any selected row is the last row, the whole move is cancelled.
             If drv.Index = GrdvPhoto.RowCount - 1 Then
-                MessageBox.Show(Me, "最終行を含む移動は行えません。", btnMoveUp.Text)
+                MessageBox.Show(Me, "最終行を含む移動は行えません。", btnMoveDown.Text)
                 Exit Sub
             Else
                 mListIndex.Add(drv.Index)

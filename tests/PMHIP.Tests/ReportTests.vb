@@ -58,8 +58,13 @@ Public Class ReportTests
         Using closer As New ModalCloser(main)
             main.btnReport.PerformClick()
             Assert.Contains(closer.Closed, Function(t) t.Contains("報告書を作成しました"))
+            main.btnPreview.PerformClick()
         End Using
         main.Close()
+        ' The preview's PDF: A4 portrait, each sheet one page wide.
+        Dim pdf = PdfSharp.Pdf.IO.PdfReader.Open(Path.ChangeExtension(main.ReportFile, ".pdf"), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+        Assert.Equal(20, pdf.PageCount)
+        Assert.All(pdf.Pages.Cast(Of PdfSharp.Pdf.PdfPage)(), Sub(pg) Assert.Equal(595, CInt(pg.Width.Point)))
         Assert.Equal(Path.Combine(_folder, _name & ".xlsx"), Path.GetFullPath(main.ReportFile))
         Assert.True(File.Exists(Path.Combine(_folder, "thum_b21b.jpg")))
 
@@ -106,6 +111,19 @@ Public Class ReportTests
         Assert.Equal(p2.GetRow(3).Height, p2.GetRow(5).Height)
         Assert.Equal(1, CType(p1, XSSFSheet).GetDrawingPatriarch().GetShapes().Count)
         Assert.Equal(2, CType(p2, XSSFSheet).GetDrawingPatriarch().GetShapes().Count)
+    End Sub
+
+    <Fact>
+    Public Sub BlankNameWritesNoReportAndKeepsTheWindow()
+        Dim main = Start(True)
+        main.txtTatemonoName.Text = "  "
+        Using closer As New ModalCloser(main)
+            main.btnReport.PerformClick()
+            Assert.Contains(closer.Closed, Function(t) t.Contains("建物名称を入力してください"))
+        End Using
+        Assert.True(main.Visible)
+        main.Close()
+        Assert.Null(main.ReportFile)
     End Sub
 
     <Fact>
