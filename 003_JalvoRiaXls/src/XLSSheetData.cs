@@ -115,8 +115,8 @@ namespace JalvoRia.Xls
 					{
 						if (xfno == 15)
 						{
-							if ((row.ixfe & 0xff) != 15)
-								return row.ixfe & 0xff;
+							if (row.ixfe != 15)
+								return row.ixfe;
 						}
 					}
 				}
@@ -441,22 +441,23 @@ namespace JalvoRia.Xls
 							break;
 						counter2++;
 					}
+					// 隙間のセルは列 x からの書式を持つ
+					MULBLANK gap = new MULBLANK();
+					gap.rw = (ushort)sy;
+					gap.colFirst = (ushort)x;
+					gap.rgixfe = new short[counter2 + 1];
+					Array.Copy(mulBlank.rgixfe, x - sx, gap.rgixfe, 0, counter2);
 					if (counter2 == 1)
 					{
-						mulBlank.colFirst = (ushort)x;
-                        if (data.SortedAppend((short)BIFFRECORDTYPE.BLANK, 6, mulBlank.GetBytes(), (ushort)sy, (short)x, (short)x, 0, 0) != 0)
+                        if (data.SortedAppend((short)BIFFRECORDTYPE.BLANK, 6, gap.GetBytes(), (ushort)sy, (short)x, (short)x, 0, 0) != 0)
                             {ey = -1;break;}
-						mulBlank.colFirst = (ushort)xx;
 						continue;
 					}
 					int len1 = (int)counter2;
 					int len2 = (int)(len1 * 2);
-					mulBlank.colFirst = (ushort)x;
-					mulBlank.rgixfe[len1] = (short)(x + counter2 - 1);
-                    if (data.SortedAppend((short)BIFFRECORDTYPE.MULBLANK, (short)(len2 + 6), mulBlank.GetBytes(), (ushort)sy, (short)x, (short)(x + counter2 - 1), 0, 0) != 0)
+					gap.rgixfe[len1] = (short)(x + counter2 - 1);
+                    if (data.SortedAppend((short)BIFFRECORDTYPE.MULBLANK, (short)(len2 + 6), gap.GetBytes(), (ushort)sy, (short)x, (short)(x + counter2 - 1), 0, 0) != 0)
                         {ey = -1; break;}
-					mulBlank.colFirst = (ushort)xx;
-					mulBlank.rgixfe[len1] = xx;
 					x = (int)(x + counter2 - 1);
 				}
 			}

@@ -88,6 +88,17 @@ namespace JalvoRia.Tests
 		}
 
 		[Fact]
+		public void SetXfExt_GapAfterAnExistingCellTakesItsOwnColumnsFormat()
+		{
+			var s = NewSheet();
+			s.xlsBookData.xf.Add(Attr(a => a.ifnt = 5));	// 16: 列 2 の書式
+			s.colWidth.Append(0x7D, 12, Rec(0, 2, 2, 2048, 16, 0, 0).Skip(4).ToArray());
+			Call(s, "SetXf", 0, 1, new CELLATTR { dgTop = 1 }, false);
+			Assert.Equal(0, Call(s, "SetXfExt", 0, 1, 3, 1, new CELLATTR { dgLeft = 1 }, true));
+			Assert.Equal("201:1,0,20 BE:1,1,18,19,18,3", Dump(s.data));
+		}
+
+		[Fact]
 		public void SetXfToAttr_DecodesXfFieldsAndSwapsColoursOfSolidFill()
 		{
 			var b = new byte[20];
