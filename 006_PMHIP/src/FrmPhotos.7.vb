@@ -136,15 +136,19 @@ Partial Public Class FrmPhotos
             For Each mStrFile As String In mFilesAdd
 
                 ' The stored name is built from the current time to the millisecond, not from the
-                ' source file name.
+                ' source file name. A name already taken in the same millisecond is built again.
                 Dim msNewFileName As String = "UserAddPhotos\PHOTO_" & DateTime.Now.ToString("yyyyMMddHHmmssfff") & IO.Path.GetExtension(mStrFile)
+                Do While IO.File.Exists(Path & "\" & msNewFileName)
+                    msNewFileName = "UserAddPhotos\PHOTO_" & DateTime.Now.ToString("yyyyMMddHHmmssfff") & IO.Path.GetExtension(mStrFile)
+                Loop
 
-                ' A failed copy is ignored, and the row below is still added with the new name.
+                ' A failed copy is ignored, and no row is added for that file.
                 Try
                     '追加ファイルを移動する
                     IO.File.Copy(mStrFile, Path & "\" & msNewFileName, True)
                 Catch ex As Exception
                     '既にHIPFIleを開いていた等の理由ファイル移動に失敗した場合に無視する
+                    Continue For
                 End Try
 
                 '写真一覧に行追加

@@ -424,8 +424,8 @@ Public Class clsExcelTypeB
                     clsExcel.LineStyleDoubleAdd(Creator, "**ResultB09_DL", 60)
             End Select
 
-            ' On this sheet B10 takes part in the judgment only through its two sub-checks. Check2
-            ' or Check3 equal to 1 sets flagFuka, while B10.Result itself never sets it here.
+            ' B10 takes part in the judgment through its two sub-checks, where Check2 or Check3
+            ' equal to 1 sets flagFuka, and through B10.Result below, where code 1 sets it.
             Select Case Data.B10.Check2
                 Case 1
                     Creator.Cell("**ResultB10_Check2_1").Str = "■"
@@ -453,12 +453,13 @@ Public Class clsExcelTypeB
             End Select
 
             ' The third box of both B10 sub-checks follows B10.Result. Code 3 ticks both, and
-            ' codes 1 and 2 clear both. Any other value clears both and draws the double line on
-            ' both sub-check rows.
+            ' codes 1 and 2 clear both; code 1 also sets flagFuka, as on 第2面. Any other value
+            ' clears both and draws the double line on both sub-check rows.
             Select Case Data.B10.Result
                 Case 1, 2
                     Creator.Cell("**ResultB10_Check2_3").Str = "□"
                     Creator.Cell("**ResultB10_Check3_3").Str = "□"
+                    If Data.B10.Result = 1 Then flagFuka = True
                 Case 3
                     Creator.Cell("**ResultB10_Check2_3").Str = "■"
                     Creator.Cell("**ResultB10_Check3_3").Str = "■"
@@ -1067,10 +1068,8 @@ Public Class clsExcelTypeB
                     clsExcel.LineStyleDoubleAdd(Creator, "**ResultB09_DL", 60)
             End Select
 
-            ' On this sheet B10.Result has its own three boxes, and code 1 sets flagFuka. 重要事項説明用
-            ' does not do this, so when B10.Result is the only item coded 1, the two sheets show
-            ' different overall judgments. Codes outside 1 to 3 draw the double lines on both
-            ' sub-check rows here.
+            ' On this sheet B10.Result has its own three boxes, and code 1 sets flagFuka, as on
+            ' 重要事項説明用. Codes outside 1 to 3 draw the double lines on both sub-check rows here.
             Select Case Data.B10.Result
                 Case 1
                     Creator.Cell("**ResultB10_1").Str = "■"
@@ -3571,32 +3570,38 @@ Public Class clsExcelTypeB
                         ' that thumbnail, not the original file, is what gets embedded. The path
                         ' passed in is the trimmed building-name folder plus the stored file name.
                         _thumb = PhotoWeightSaving(PhotoFolder & _photo.FileName)
-                        Dim _buPicture As New System.Drawing.Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(_thumb)))
-                        ' Chooses the drawn width. The photo is first scaled to width 96, and if
-                        ' that makes it taller than 72 it is drawn 71 wide instead. A 4000 × 3000
-                        ' photo gives 3000 × 96 / 4000 = 72, which is not above 72, so the width
-                        ' stays 96. A 3000 × 4000 photo gives 128, so the width becomes 71.
-                        If _buPicture.Height * (96 / _buPicture.Width) > 72 Then
-                            _IBuPhotoMergeRows_OneRow = 71
-                        Else
-                            _IBuPhotoMergeRows_OneRow = 96
-                        End If
-                        ' The height keeps the aspect ratio at the chosen width. 4000 × 3000 at
-                        ' width 96 gives 72. 3000 × 4000 at width 71 gives 4000 × 71 / 3000 =
-                        ' 94.67, which CInt rounds to 95. CInt rounds exact halves to the even
-                        ' integer, so 72.5 would become 72.
-                        _tmpHeight = CInt(_buPicture.Height * (_IBuPhotoMergeRows_OneRow / _buPicture.Width))
+                        ' A photo missing from the folder gets no thumbnail; its box stays empty,
+                        ' and its number and comment are still written.
+                        If _thumb <> String.Empty Then
+                            Dim _buPicture As New System.Drawing.Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(_thumb)))
+                            ' Chooses the drawn width. The photo is first scaled to width 96, and if
+                            ' that makes it taller than 72 it is drawn 71 wide instead. A 4000 × 3000
+                            ' photo gives 3000 × 96 / 4000 = 72, which is not above 72, so the width
+                            ' stays 96. A 3000 × 4000 photo gives 128, so the width becomes 71.
+                            If _buPicture.Height * (96 / _buPicture.Width) > 72 Then
+                                _IBuPhotoMergeRows_OneRow = 71
+                            Else
+                                _IBuPhotoMergeRows_OneRow = 96
+                            End If
+                            ' The height keeps the aspect ratio at the chosen width. 4000 × 3000 at
+                            ' width 96 gives 72. 3000 × 4000 at width 71 gives 4000 × 71 / 3000 =
+                            ' 94.67, which CInt rounds to 95. CInt rounds exact halves to the even
+                            ' integer, so 72.5 would become 72.
+                            _tmpHeight = CInt(_buPicture.Height * (_IBuPhotoMergeRows_OneRow / _buPicture.Width))
 
-                        ' The two offsets are (100 − width) / 2 and (75 − height) / 2, which
-                        ' center the drawn image in a 100 × 75 box at column 1 of the photo's row.
-                        ' For a 96 × 72 image they are 2 and 1.5. To change the box size, change
-                        ' 100 and 75 here together with 96 and 72 in the test above.
-                        Creator.Pos(1, _Row + _BuPhotoMergeRows_OneRow).Drawing.AddImage(_buPicture, _
-                                                                                        (100 - _IBuPhotoMergeRows_OneRow) / 2, _
-                                                                                        (75 - _tmpHeight) / 2, _
-                                                                                        0, 0, _
-                                                                                        _IBuPhotoMergeRows_OneRow, _
-                                                                                        _tmpHeight)
+                            ' The two offsets are (100 − width) / 2 and (75 − height) / 2, which
+                            ' center the drawn image in a 100 × 75 box at column 1 of the photo's row.
+                            ' For a 96 × 72 image they are 2 and 1.5. To change the box size, change
+                            ' 100 and 75 here together with 96 and 72 in the test above.
+                            Creator.Pos(1, _Row + _BuPhotoMergeRows_OneRow).Drawing.AddImage(_buPicture, _
+                                                                                            (100 - _IBuPhotoMergeRows_OneRow) / 2, _
+                                                                                            (75 - _tmpHeight) / 2, _
+                                                                                            0, 0, _
+                                                                                            _IBuPhotoMergeRows_OneRow, _
+                                                                                            _tmpHeight)
+                            ' AddImage has copied the pixels, so the Bitmap is released here.
+                            _buPicture.Dispose()
+                        End If
                         ' The comment cell holds the recorded data comment, a line break, and then
                         ' the typed-in comment. When one of them is empty, the cell still contains
                         ' the line break.
@@ -3604,8 +3609,6 @@ Public Class clsExcelTypeB
                                     _Row + _BuPhotoMergeRows_OneRow).Str = _photo.DataComment & _
                                                                             vbNewLine & _
                                                                             _photo.InputComment
-                        ' Only the reference is cleared here. The next photo gets a new Bitmap.
-                        _buPicture = Nothing
 
                         _BuPhotoMergeRows_OneRow = _BuPhotoMergeRows_OneRow + 1
                     Next
@@ -3698,6 +3701,7 @@ Public Class clsExcelTypeB
         Using fs As New IO.FileStream(Response, IO.FileMode.Create)
             bmp.Save(fs, jinfo, parms)
         End Using
+        bmp.Dispose()
 
         Return Response
     End Function

@@ -134,24 +134,25 @@ Public Class PhotosTests
     Public Sub AddPhotoCopiesTheFilesAndStoresTickedRows()
         Dim src = Path.Combine(_folder, "src")
         Directory.CreateDirectory(src)
-        Dim files = {Jpeg("1.jpg", 1600, src), Jpeg("2.jpg", 48, src)}
+        ' Small files are copied within one millisecond of each other, and each keeps its own name.
+        Dim files = {Jpeg("1.jpg", 1600, src), Jpeg("2.jpg", 48, src)}.Concat(Enumerable.Range(3, 10).Select(Function(i) Jpeg(i & ".jpg", 8, src))).ToArray()
         Dim main = Me.Main(False, "【 ６ 】 内壁(構造)")
         Ledger(main, Sub(f)
                          f.cmbSelInsp.SelectedIndex = 3
                          PickFiles(files)
                          f.btnAddPhoto.PerformClick()
-                         Assert.Equal(2, f.GrdvPhoto.Rows.Count)
+                         Assert.Equal(12, f.GrdvPhoto.Rows.Count)
                          Assert.Equal(48, CType(f.GrdvPhoto.Rows(1).Cells(Col.写真).Value, Bitmap).Width)
                      End Sub)
         Dim stored = main.Data.A06.Photos
-        Assert.Equal(2, stored.Count)
+        Assert.Equal(12, stored.Select(Function(x) x.FileName).Distinct().Count())
         Assert.All(stored, Sub(x)
                                Assert.Matches("^UserAddPhotos\\PHOTO_\d{17}\.jpg$", x.FileName)
                                Assert.True(File.Exists(Path.Combine(_folder, x.FileName.Replace("\", "/"))))
                                Assert.True(x.SelPict)
                                Assert.Equal(3, x.Check)
                            End Sub)
-        Ledger(main, Sub(f) Assert.Equal(2, f.GrdvPhoto.Rows.Count))
+        Ledger(main, Sub(f) Assert.Equal(12, f.GrdvPhoto.Rows.Count))
         main.Close()
     End Sub
 

@@ -51,7 +51,11 @@ Public Class ReportTests
         screen.Check1_a1.Text = "北面"
         main.Data.Info.CreateDate = "2024/05/01"
         main.Data.B01.Result = 2
+        main.Data.B10.Result = 1
         main.Data.B01.Photos.Add(Photo("b01.jpg", "基礎", "ひび"))
+        ' A photo gone from the folder keeps its row and comment, without a picture.
+        main.Data.B01.Photos.Add(Photo("gone.jpg", "", "なし"))
+        File.Delete(Path.Combine(_folder, "gone.jpg"))
         main.Data.B21.Photos.Add(Photo("b21a.jpg", "", ""))
         main.Data.B21.Photos.Add(Photo("b21b.jpg", "", "2枚目"))
 
@@ -87,6 +91,9 @@ Public Class ReportTests
 
         Assert.Equal("2024年5月1日", at("重要事項説明用", "**CreateDate").ToString())
         Assert.Equal("■", at("重要事項説明用", "**ResultB01_2").ToString())
+        ' B10 needing repair fails the overall judgment on both sheets.
+        Assert.Equal("■", at("重要事項説明用", "**Judgment_1").ToString())
+        Assert.Equal("■", at("第2面", "**Judgment_1").ToString())
         Assert.Equal("■", at("第16面", "**B21_Check1_2").ToString())
         Assert.Equal("北面", at("第16面", "**B21_Check1_a1").ToString())
 
@@ -106,6 +113,7 @@ Public Class ReportTests
         Dim p1 = book.GetSheet("現況写真1"), p2 = book.GetSheet("現況写真2")
         Assert.Equal("【 １ 】 基礎(構造)", p1.GetRow(2).GetCell(0).ToString())
         Assert.Equal("基礎" & vbLf & "ひび", p1.GetRow(3).GetCell(2).ToString())
+        Assert.Equal(vbLf & "なし", p1.GetRow(4).GetCell(2).ToString())
         Assert.Equal("【２１】 調査時の状況", p2.GetRow(2).GetCell(0).ToString())
         Assert.Equal("2", p2.GetRow(4).GetCell(0).ToString())
         Assert.Equal(p2.GetRow(3).Height, p2.GetRow(5).Height)
