@@ -698,15 +698,12 @@ namespace JalvoRia.ExcelCreator
             //Streamの取り込み
             try
             {
-                // The whole stream is read from its current position in a single Read, so it must
-                // be seekable and must fit in an int-sized buffer. A shorter read leaves trailing
-                // zero bytes.
-                byte[] data = new byte[sourceStream.Length];
-                sourceStream.Read(data, 0, (int)sourceStream.Length);
+                // The whole stream is copied from its start, so it must be seekable.
+                sourceStream.Position = 0;
 
                 FileStream fileStream;
                 fileStream = new FileStream(workFileName, FileMode.Create);
-                fileStream.Write(data, 0, data.Length);
+                sourceStream.CopyTo(fileStream);
                 fileStream.Close();
             }
             catch

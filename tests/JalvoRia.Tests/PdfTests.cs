@@ -84,7 +84,9 @@ namespace JalvoRia.Tests
             {
                 byte[] xls;
                 using (var ms = new MemoryStream()) { Book(new HSSFWorkbook()).Write(ms); xls = ms.ToArray(); }
-                var creator = new PdfCreator(new MemoryStream(xls), ExcelFileType.xls)
+                var source = new MemoryStream();
+                source.Write(xls, 0, xls.Length);	// 書き終えた位置のまま渡す
+                var creator = new PdfCreator(source, ExcelFileType.xls)
                     { PdfQuality = 72, PdfUserPassword = "user", PdfEncryptionType = PdfEncryptionType.NoneEncryption };
                 Assert.Single(Directory.GetFiles(dir));
                 var output = new MemoryStream();
