@@ -154,7 +154,8 @@ namespace JalvoRia.ExcelCreator.Xlsx
 
 				if (!noDraw && bitmap != null)
 				{
-					graphics.FillPolygon(CreatePattern(bitmap, dotSpace, foreColor, backColor, isTexture), ptLine, System.Drawing.Drawing2D.FillMode.Winding);
+					using (TextureBrush patternBrush = CreatePattern(bitmap, dotSpace, foreColor, backColor, isTexture))
+						graphics.FillPolygon(patternBrush, ptLine, System.Drawing.Drawing2D.FillMode.Winding);
 				}
 			}
 			else if ((style & 0x00000007) == 4)
@@ -166,11 +167,11 @@ namespace JalvoRia.ExcelCreator.Xlsx
 			{
 				if (noDraw)
 				{
-					graphics.DrawRectangle(new Pen(Color.White), rc.X, rc.Y, rc.Width, rc.Height);
+					graphics.DrawRectangle(new Pen(Color.White), rc.X, rc.Y, rc.Width - rc.X, rc.Height - rc.Y);
 					return;
 				}
 				System.Drawing.Drawing2D.GraphicsPath path = new System.Drawing.Drawing2D.GraphicsPath();
-				path.AddPolygon(pt);
+				path.AddPolygon(ptLine);
 				Region regionOld = graphics.Graphics.Clip;
 				Region regionPolygon = new Region(path);
 				// Intersecting with the existing clip keeps the hatching inside both the polygon
@@ -189,6 +190,10 @@ namespace JalvoRia.ExcelCreator.Xlsx
 					graphics.DrawLine(blackPen, rc.X + i, rc.Y, rc.X + 1, rc.Y + i - 1);
 				}
 				graphics.ResetClip(regionOld, System.Drawing.Drawing2D.CombineMode.Replace);
+				blackPen.Dispose();
+				path.Dispose();
+				regionPolygon.Dispose();
+				regionOld.Dispose();
 			}
 		}
 
@@ -206,7 +211,11 @@ namespace JalvoRia.ExcelCreator.Xlsx
 					Graphics g = Graphics.FromImage(newBitmap);
 					g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 					g.DrawImage(bitmap, 0, 0, width, height);
-					return new TextureBrush(newBitmap);
+					g.Dispose();
+					// TextureBrush keeps its own copy of the image.
+					TextureBrush textureBrush = new TextureBrush(newBitmap);
+					newBitmap.Dispose();
+					return textureBrush;
 				}
 				return new TextureBrush(bitmap);
 			}
@@ -219,6 +228,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
 		{
 			Bitmap bitmap2 = CreateBitmap(bitmap, brushZoom, foreColor, backColor, graphics.Graphics.DpiX, graphics.Graphics.DpiY);
 			TextureBrush brush = new TextureBrush(bitmap2);
+			bitmap2.Dispose();
 			return brush;
 		}
 
@@ -259,7 +269,11 @@ namespace JalvoRia.ExcelCreator.Xlsx
 			Graphics gr1 = Graphics.FromImage(bmpOut2);
 			TextureBrush brush2 = new TextureBrush(bmp);
 			gr1.FillRectangle(brush2, 0, 0, (int)(mp * 4 * ax / 96), (int)(border * 4 * ay / 96));
+			gr1.Dispose();
+			brush2.Dispose();
+			bmp.Dispose();
 			bmp = new Bitmap(bmpOut2, (int)(mp * 4 * ax / 96), (int)(border * 4 * ay / 96));
+			bmpOut2.Dispose();
 			float h = border * ax / 96 * brushZoom;
 			float w = mp * ay / 96 * brushZoom;
 
@@ -271,10 +285,14 @@ namespace JalvoRia.ExcelCreator.Xlsx
 			gr.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 			gr.DrawImage(bmp, new RectangleF(0, 0, w * ax / 96, h * ay / 96),
 				new RectangleF(4 * ax / 96, 4 * ay / 96, mp * ax / 96, border * ay / 96), GraphicsUnit.Pixel);
+			gr.Dispose();
+			bmp.Dispose();
 
 			// The final size is the tile size times DPI/96 times brushZoom. For example, an 8×8
 			// tile at 96 dpi and zoom 2 gives 16×16.
-			return new Bitmap(bmpOut, (int)w, (int)h);
+			Bitmap result = new Bitmap(bmpOut, (int)w, (int)h);
+			bmpOut.Dispose();
+			return result;
 		}
 
 		private void DrawPattern(Brush brush, RectangleF rc)

@@ -122,6 +122,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                 }
             }
 
+            fontFamily.Dispose();
             return resultStyle;
         }
 
@@ -391,7 +392,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                             {
                                 ppat[i] = ppat[i] / 3;
                             }
-                            PolylineEx(pt, count, weight / 3, style, foreColor, backColor, ppat);
+                            PolylineEx(pt, cnt, weight / 3, style, foreColor, backColor, ppat);
                         }
                         break;
                     default:
@@ -685,7 +686,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                                 }
                                 // Lines one pixel wide or less, with no fill pattern, are drawn as
                                 // a plain line between the edge points instead of a polygon.
-                                graphics.DrawLine(new System.Drawing.Pen(foreColor), lpt[1], lpt[2]);
+                                graphics.DrawLine(pen, lpt[1], lpt[2]);
                             }
                         }
                         break;
@@ -720,7 +721,8 @@ namespace JalvoRia.ExcelCreator.Xlsx
                     else work -= len;
                 }
             }
-           
+            pen.Dispose();
+            brush.Dispose();
         }
 
 
