@@ -3,6 +3,9 @@
 set -e
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all LANG=ja_JP.UTF-8
+# The ledger's file dialog opens on the desktop: an empty one keeps Mono's dialog from
+# making thumbnails there, which can hang it when it closes.
+export XDG_DESKTOP_DIR=$(mktemp -d)
 if [ -f stubs/Makefile ]; then make -s -C stubs; fi
 dotnet build PMHIP.slnx -nologo -v q -clp:ErrorsOnly
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
