@@ -137,10 +137,10 @@ Partial Public Class FrmPhotos
 
                 ' The stored name is built from the current time to the millisecond, not from the
                 ' source file name. A name already taken in the same millisecond is built again.
-                Dim msNewFileName As String = "UserAddPhotos\PHOTO_" & DateTime.Now.ToString("yyyyMMddHHmmssfff") & IO.Path.GetExtension(mStrFile)
-                Do While IO.File.Exists(Path & "\" & msNewFileName)
+                Dim msNewFileName As String
+                Do
                     msNewFileName = "UserAddPhotos\PHOTO_" & DateTime.Now.ToString("yyyyMMddHHmmssfff") & IO.Path.GetExtension(mStrFile)
-                Loop
+                Loop While IO.File.Exists(Path & "\" & msNewFileName)
 
                 ' A failed copy is ignored, and no row is added for that file.
                 Try
