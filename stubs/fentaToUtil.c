@@ -1,6 +1,6 @@
 /*
  * Stand-in for the vendor's Windows plugin Plugins\x64\fentaToUtil.DLL, called by
- * the fentaTo classes in 006_PMHIP/src/fentaTo (mapped by the dllmap in PMHIP.exe.config).
+ * the fentaTo classes in PMHIP/fentaTo (mapped by the dllmap in PMHIP.exe.config).
  * File calls work on the Linux file system; a failure sets errno to the Win32 code
  * (2 file not found, 3 path not found, 5 access denied, 80 file exists, ...) that
  * Mono hands to Marshal.GetLastWin32Error. The dialogs are shown by zenity.

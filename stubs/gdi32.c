@@ -1,6 +1,6 @@
 /*
  * Stand-in for Windows gdi32.dll: CreateDC, CreateCompatibleDC, DeleteDC and DeleteEnhMetaFile,
- * as called by 002_JalvoRiaExcelCreator/src/Hdc.cs and Henhmetafile.cs (mapped by the dllmap in
+ * as called by JalvoRia/ExcelCreator/Hdc.cs and Henhmetafile.cs (mapped by the dllmap in
  * JalvoRia.ExcelCreator.dll.config). A device that hands out and frees handles: a display DC for
  * the driver "DISPLAY", no printers (a named printer fails), memory DCs from CreateCompatibleDC.
  */
