@@ -35,20 +35,20 @@ Public Class clsExcelTypeB
         現況写真
     End Enum
 
-    Private iUpperCol As Object = 14
-    Private iUpperRow As Object = 6
-    Private iLowerCol As Object = 14
-    Private iLowerRow As Object = 34
-    Private iResultAriCol As Object = 18
-    Private iResultNasiCol As Object = 21
-    Private iResultFukaCol As Object = 24
-    Private iResultBuiCol As Object = 32
-    Private iUpperResultRow As Object = 1
-    Private iLowerResultRow As Object = 29
-    Private iUpperBikouCol As Object = 15
-    Private iUpperBikouRow As Object = 25
-    Private iLowerBikouCol As Object = 15
-    Private iLowerBikouRow As Object = 53
+    Private iUpperCol As Integer = 14
+    Private iUpperRow As Integer = 6
+    Private iLowerCol As Integer = 14
+    Private iLowerRow As Integer = 34
+    Private iResultAriCol As Integer = 18
+    Private iResultNasiCol As Integer = 21
+    Private iResultFukaCol As Integer = 24
+    Private iResultBuiCol As Integer = 32
+    Private iUpperResultRow As Integer = 1
+    Private iLowerResultRow As Integer = 29
+    Private iUpperBikouCol As Integer = 15
+    Private iUpperBikouRow As Integer = 25
+    Private iLowerBikouCol As Integer = 15
+    Private iLowerBikouRow As Integer = 53
 
     ''' <summary>
     ''' Every sheet method changes Creator.SheetNo, so all cell writes depend on the sheet that was
