@@ -1,4 +1,3 @@
-Imports JalvoRia.ExcelCreator.Shared
 ''' <summary>
 ''' Fills the type B report workbook held by Creator from one Inspection. Each public sheet method
 ''' selects its sheet by name, writes ■ or □ and text into cells addressed by "**" markers, and
