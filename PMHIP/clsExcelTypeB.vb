@@ -9,8 +9,7 @@ Public Class clsExcelTypeB
     ''' <summary>
     ''' Each member name is passed through ToString to SheetNo2 as a sheet name. A member therefore
     ''' has to match a sheet name in the template workbook exactly, and renaming a member means
-    ''' renaming the sheet too. 第11面 passes its name as a literal string, so a rename of that member
-    ''' would not reach it.
+    ''' renaming the sheet too.
     ''' </summary>
     Public Enum Report
         重要事項説明用
@@ -2345,9 +2344,7 @@ Public Class clsExcelTypeB
         Dim Response As Boolean = False
 
         Try
-            ' The sheet name is a literal instead of Report.第11面.ToString. It is the same string
-            ' today, but a rename of the enum member would not carry over to this line.
-            Creator.SheetNo = Creator.SheetNo2("第11面")
+            Creator.SheetNo = Creator.SheetNo2(Report.第11面.ToString)
 
             Creator.Cell("**B10_Result1").Str = "□"
             Creator.Cell("**B10_Result2").Str = "□"
@@ -3370,7 +3367,7 @@ Public Class clsExcelTypeB
 
         ' This is the index of the template photo sheet. The copies are placed at the indices
         ' right after it.
-        Dim _PhotoSheet As Integer = Me.Creator.SheetNo2("現況写真")
+        Dim _PhotoSheet As Integer = Me.Creator.SheetNo2(Report.現況写真.ToString)
 
         ' Three is the grouping unit for the formatted rows. Each photo still takes a single row
         ' with its number in column 0, its image in column 1 and its comments in column 2.
