@@ -3371,7 +3371,7 @@ Public Class clsExcelTypeB
 
         ' Three is the grouping unit for the formatted rows. Each photo still takes a single row
         ' with its number in column 0, its image in column 1 and its comments in column 2.
-        Dim _BuPhotoColumsCountPerPage As Integer = 3
+        Dim _BuPhotoColumnsCountPerPage As Integer = 3
 
         Dim _BuPhotoRowsCountPerPage As Integer = 3
 
@@ -3383,8 +3383,8 @@ Public Class clsExcelTypeB
 
         Dim _totalRow As Integer = _Row + _BuPhotoRows_All
 
-        Dim _BuPhotoMergeRows_OneRow As Integer = 0
-        Dim _IBuPhotoMergeRows_OneRow As Integer = 0
+        Dim _PhotoIndex As Integer = 0
+        Dim _tmpWidth As Integer = 0
 
         Dim i As Integer
 
@@ -3524,13 +3524,13 @@ Public Class clsExcelTypeB
                     ' Counts the groups of three photos in this section, rounded up. 5 photos give
                     ' Ceiling(5 / 3) = 2, 3 photos give 1, and 1 photo gives 1. Count is at least
                     ' 1 here because only non-empty lists were added to the dictionary.
-                    _BuPhotoRows_All = CType(Math.Ceiling(_dataList.Value.Count / _BuPhotoColumsCountPerPage), Integer)
+                    _BuPhotoRows_All = CType(Math.Ceiling(_dataList.Value.Count / _BuPhotoColumnsCountPerPage), Integer)
 
                     ' This is the row just past the last formatted photo row. With _Row = 3 and 5
                     ' photos: 3 + 3 × 2 = 9, so rows 3 to 8 are formatted (six rows) and the
                     ' photos fill rows 3 to 7. The formatted block is the photo count rounded up
                     ' to a multiple of three.
-                    _totalRow = _Row + (_BuPhotoColumsCountPerPage * _BuPhotoRows_All)
+                    _totalRow = _Row + (_BuPhotoColumnsCountPerPage * _BuPhotoRows_All)
 
 
                     ' Copies the copied sheet's first photo row (row _Row) onto each following
@@ -3547,12 +3547,12 @@ Public Class clsExcelTypeB
                     ' column 0, row 2 of the copied sheet, above the first photo row.
                     Creator.Pos(0, 2).Str = _dataList.Key
 
-                    ' These counters are reset for each section. _BuPhotoMergeRows_OneRow holds
+                    ' These counters are reset for each section. _PhotoIndex holds
                     ' the index of the current photo within the section and therefore its row
-                    ' offset from _Row. _IBuPhotoMergeRows_OneRow holds the drawn width chosen
+                    ' offset from _Row. _tmpWidth holds the drawn width chosen
                     ' below.
-                    _BuPhotoMergeRows_OneRow = 0
-                    _IBuPhotoMergeRows_OneRow = 0
+                    _PhotoIndex = 0
+                    _tmpWidth = 0
                     _tmpHeight = 0
 
                     For Each _photo In _dataList.Value
@@ -3561,7 +3561,7 @@ Public Class clsExcelTypeB
                         ' photo of a section is numbered 1 and sits on row _Row, the next one is 2
                         ' on row _Row + 1, and so on. The counter is reset per section, so
                         ' numbering restarts on every copied sheet.
-                        Creator.Pos(0, _Row + _BuPhotoMergeRows_OneRow).Str = _BuPhotoMergeRows_OneRow + 1
+                        Creator.Pos(0, _Row + _PhotoIndex).Str = _PhotoIndex + 1
                         ' Each photo is re-encoded to a low-quality JPEG next to the original, and
                         ' that thumbnail, not the original file, is what gets embedded. The path
                         ' passed in is the trimmed building-name folder plus the stored file name.
@@ -3575,26 +3575,26 @@ Public Class clsExcelTypeB
                             ' photo gives 3000 × 96 / 4000 = 72, which is not above 72, so the width
                             ' stays 96. A 3000 × 4000 photo gives 128, so the width becomes 71.
                             If _buPicture.Height * (96 / _buPicture.Width) > 72 Then
-                                _IBuPhotoMergeRows_OneRow = 71
+                                _tmpWidth = 71
                             Else
-                                _IBuPhotoMergeRows_OneRow = 96
+                                _tmpWidth = 96
                             End If
                             ' The height keeps the aspect ratio at the chosen width. 4000 × 3000 at
                             ' width 96 gives 72. 3000 × 4000 at width 71 gives 4000 × 71 / 3000 =
                             ' 94.67, which CInt rounds to 95. CInt rounds exact halves to the even
                             ' integer, so 72.5 would become 72.
-                            _tmpHeight = CInt(_buPicture.Height * (_IBuPhotoMergeRows_OneRow / _buPicture.Width))
+                            _tmpHeight = CInt(_buPicture.Height * (_tmpWidth / _buPicture.Width))
 
                             ' The two offsets are (100 − width) / 2 and (75 − height) / 2, which
                             ' center the drawn image in a 100 × 75 box at column 1 of the photo's row.
                             ' For a 96 × 72 image they are 2 and 1.5. To change the box size, change
                             ' 100 and 75 here together with 96 and 72 in the test above.
-                            Creator.Pos(1, _Row + _BuPhotoMergeRows_OneRow).Drawing.AddImage(_buPicture, _
-                                                                                            (100 - _IBuPhotoMergeRows_OneRow) / 2, _
-                                                                                            (75 - _tmpHeight) / 2, _
-                                                                                            0, 0, _
-                                                                                            _IBuPhotoMergeRows_OneRow, _
-                                                                                            _tmpHeight)
+                            Creator.Pos(1, _Row + _PhotoIndex).Drawing.AddImage(_buPicture, _
+                                                                               (100 - _tmpWidth) / 2, _
+                                                                               (75 - _tmpHeight) / 2, _
+                                                                               0, 0, _
+                                                                               _tmpWidth, _
+                                                                               _tmpHeight)
                             ' AddImage has copied the pixels, so the Bitmap is released here.
                             _buPicture.Dispose()
                         End If
@@ -3602,11 +3602,11 @@ Public Class clsExcelTypeB
                         ' the typed-in comment. When one of them is empty, the cell still contains
                         ' the line break.
                         Creator.Pos(2, _
-                                    _Row + _BuPhotoMergeRows_OneRow).Str = _photo.DataComment & _
-                                                                            vbNewLine & _
-                                                                            _photo.InputComment
+                                    _Row + _PhotoIndex).Str = _photo.DataComment & _
+                                                               vbNewLine & _
+                                                               _photo.InputComment
 
-                        _BuPhotoMergeRows_OneRow = _BuPhotoMergeRows_OneRow + 1
+                        _PhotoIndex = _PhotoIndex + 1
                     Next
 
                 Next
