@@ -1118,7 +1118,7 @@ Public Class clsExcelTypeB
 
             ' This block only sets the third box of each sub-check: code 3 ticks both and
             ' everything else clears both. The double lines for other codes are drawn in the Case
-            ' Else at 996.
+            ' Else above.
             Select Case Data.B10.Result
                 Case 3
                     Creator.Cell("**ResultB10_Check2_3").Str = "■"
@@ -3353,7 +3353,7 @@ Public Class clsExcelTypeB
         Dim Response As Boolean = False
 
         ' The photo folder is SaveFolder\SAVE\<trimmed building name>\. This line, the sheet
-        ' lookup at 3230, and the clsConfig construction all run before the Try. An exception
+        ' lookup below, and the clsConfig construction all run before the Try. An exception
         ' here, for example from Trim on a TatemonoName that is Nothing, leaves this method and
         ' Create instead of returning False.
         Dim PhotoFolder As String = Config.Load.FolderInfo.SaveFolder & _
@@ -3627,7 +3627,7 @@ Public Class clsExcelTypeB
             ' Unlike the other sheet methods, a failure here is shown to the user in a modal
             ' message box with the exception text before False is returned. Sheets already copied
             ' and filled stay in the workbook, and the template sheet is not deleted when the
-            ' exception came before 3412.
+            ' exception came before DeleteSheet.
             Dim Msg As String = "写真台帳作成中に例外が発生しました。" & vbCrLf
 
             Msg = Msg & ex.Message
@@ -3654,7 +3654,7 @@ Public Class clsExcelTypeB
         Dim bmpname As String = String.Empty
 
         ' A missing source file returns an empty string without writing anything. The caller
-        ' passes the result straight to the Bitmap constructor.
+        ' then leaves the photo's box empty.
         If Not System.IO.File.Exists(pPath) Then
             Response = String.Empty
             Return Response
