@@ -19,13 +19,13 @@ namespace JalvoRia.ExcelCreator.Xlsx
         /// Returns a font in the requested style or, failing that, the nearest style the family
         /// offers. Returns null when both attempts throw, for example for an unknown family name.
         /// </summary>
-        private System.Drawing.Font GetFontObject(string fontName, float fontSize, FontStyle fontStyle, GraphicsUnit unit, byte b)
+        private System.Drawing.Font GetFontObject(string fontName, float fontSize, FontStyle fontStyle, GraphicsUnit unit, byte gdiCharSet)
         {
             Font font = null;
 
             try
             {
-                font = new Font(fontName, fontSize, fontStyle, unit, b);
+                font = new Font(fontName, fontSize, fontStyle, unit, gdiCharSet);
             }
             catch
             {
@@ -38,7 +38,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                 try
                 {
                     System.Drawing.FontStyle fntStyle = this.SelectFontStyle(fontName, fontStyle);
-                    font = new Font(fontName, fontSize, fntStyle, unit, b);
+                    font = new Font(fontName, fontSize, fntStyle, unit, gdiCharSet);
                 }
                 catch
                 {
