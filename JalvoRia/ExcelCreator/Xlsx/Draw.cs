@@ -197,7 +197,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                 if ((style & 0xf) == 9)
                 {
                     style &= 0xfffffff0;
-                    PolylineEx(pt, cnt, weight, style | 10, foreColor, backColor, linepat);
+                    PolylineEx(pt, cnt, weight, style | (uint)LineStyle.Double2, foreColor, backColor, linepat);
                     for (int i = 0; i < cnt - 1; i++)
                     {
                         Point[] ptOne = new Point[2];
@@ -420,7 +420,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                     if (!this.noDraw)
                     {
                         Bitmap image = null;
-                        switch (((uint)((style >> 8) & 0x3f)) - 1)
+                        switch (((style >> 8) & 0x3f) - 1)
                         {
                             case 0: image = global::JalvoRia.ExcelCreator.Xlsx.Properties.Resources.line01; break;
                             case 1: image = global::JalvoRia.ExcelCreator.Xlsx.Properties.Resources.line02; break;
@@ -487,7 +487,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
             bool bRoundPlease = false;
             // Styles 2 and 10 are drawn as a row of circles, one at the start of each pattern
             // step, instead of filled dashes.
-            bool bContinuousLine = ((style & 0xf) == 2 || (style & 0xf) == 10 ? true : false);  
+            bool bContinuousLine = ((LineStyle)(style & 0xf) == LineStyle.Double || (LineStyle)(style & 0xf) == LineStyle.Double2);
 
             // Pixel width of the line. It is kept at least 1 so that the half-widths r1 and r2 are
             // defined.
