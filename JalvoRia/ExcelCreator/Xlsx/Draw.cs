@@ -498,13 +498,11 @@ namespace JalvoRia.ExcelCreator.Xlsx
             Point[] lpt = new Point[5];
             Point[] roundpt = new Point[5];
 
-            int[] patt = linepat;
-            int[] p = patt;
             int patIndex = 0;
-            int work = ConvertValue((uint)p[0]);
+            int work = ConvertValue((uint)linepat[0]);
             // A solid line gets a step length larger than any segment, so one dash covers each
             // whole segment.
-            if (p[0] == -1) work = 536870911;
+            if (linepat[0] == -1) work = 536870911;
             if (work == 0) work = 1;
             int len;
             System.Drawing.Pen pen = new System.Drawing.Pen(foreColor);
@@ -704,14 +702,14 @@ namespace JalvoRia.ExcelCreator.Xlsx
                             draw = !draw;
                         }
 
-                        if (p[patIndex] == -1)
+                        if (linepat[patIndex] == -1)
                             work = 536870911;
                         else
                         {
                             patIndex++;
                             // Reaching the 0 terminator wraps back to the first pattern entry.
-                            if (p[patIndex] == 0) patIndex = 0;
-                            work = ConvertValue((uint)p[patIndex]);
+                            if (linepat[patIndex] == 0) patIndex = 0;
+                            work = ConvertValue((uint)linepat[patIndex]);
                             // Pattern steps that scale below one pixel are raised to 1 so the loop
                             // still moves forward.
                             if (work == 0) work = 1;
