@@ -499,11 +499,11 @@ namespace JalvoRia.ExcelCreator.Xlsx
             Point[] roundpt = new Point[5];
 
             int patIndex = 0;
-            int work = ConvertValue((uint)linepat[0]);
+            int step = ConvertValue((uint)linepat[0]);
             // A solid line gets a step length larger than any segment, so one dash covers each
             // whole segment.
-            if (linepat[0] == -1) work = 536870911;
-            if (work == 0) work = 1;
+            if (linepat[0] == -1) step = 536870911;
+            if (step == 0) step = 1;
             int len;
             System.Drawing.Pen pen = new System.Drawing.Pen(foreColor);
             SolidBrush brush = new SolidBrush(foreColor);
@@ -517,14 +517,14 @@ namespace JalvoRia.ExcelCreator.Xlsx
                 int aby = Math.Abs(pt[count].Y - pt[count + 1].Y);
 
                 // Segment length rounded to the nearest pixel. For example, a 3-by-4 step gives 5.
-                int z = (int)(Math.Sqrt(abx * abx + aby * aby) + 0.5);  // 長さ
+                int segmentLength = (int)(Math.Sqrt(abx * abx + aby * aby) + 0.5);  // 長さ
 
-                for (int j = 0; j < z; )
+                for (int j = 0; j < segmentLength; )
                 {
                     // True when the current dash reaches past the end of this segment. The dash is
                     // then cut at the corner, and the rest carries over to the next segment.
-                    bRoundPlease = ((j + work) > z);
-                    len = (bRoundPlease) ? z - j : work;
+                    bRoundPlease = ((j + step) > segmentLength);
+                    len = (bRoundPlease) ? segmentLength - j : step;
                     while (draw)
                     {
                         // The start edge was already set by the corner join at the end of the last
@@ -586,7 +586,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                         // next segment. On a closed line, the segment after the last one is pt[1].
                         if ((((style >> 8) & 0x3f) != 0 || r1 > 1) && bRoundPlease == true)
                         {
-                            bool nG = false;
+                            bool hasNextSegment = false;
                             Point[] ptt = new Point[2];
                             if (count != cnt - 2)
                             {
@@ -594,7 +594,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                                 roundpt[0] = pt[count];
                                 roundpt[1] = pt[count + 1];
                                 roundpt[2] = pt[count + 2];
-                                nG = true;
+                                hasNextSegment = true;
                             }
                             else if (cnt > 2 &&
                                      pt[0].X == pt[cnt - 1].X &&
@@ -603,10 +603,10 @@ namespace JalvoRia.ExcelCreator.Xlsx
                                 roundpt[0] = pt[count];
                                 roundpt[1] = pt[count + 1];
                                 roundpt[2] = pt[1];
-                                nG = true;
+                                hasNextSegment = true;
                             }
 
-                            if (nG == true)
+                            if (hasNextSegment == true)
                             {
                                 int cnt2 = 3;
                                 Point[] rpt2;
@@ -675,7 +675,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                             {
                                 // When the dash covers the whole segment, the exact end points are
                                 // used instead of the rounded trigonometric ones.
-                                if (len == z)
+                                if (len == segmentLength)
                                 {
                                     lpt[1].X = pt[count].X;
                                     lpt[1].Y = pt[count].Y;
@@ -691,7 +691,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
                     }
                     // Advances along the segment by the current step, even when the step was a gap
                     // that drew nothing.
-                    j += work;
+                    j += step;
                     if (!bRoundPlease)
                     {
                         // 4頂点作成の外側
@@ -703,20 +703,20 @@ namespace JalvoRia.ExcelCreator.Xlsx
                         }
 
                         if (linepat[patIndex] == -1)
-                            work = 536870911;
+                            step = 536870911;
                         else
                         {
                             patIndex++;
                             // Reaching the 0 terminator wraps back to the first pattern entry.
                             if (linepat[patIndex] == 0) patIndex = 0;
-                            work = ConvertValue((uint)linepat[patIndex]);
+                            step = ConvertValue((uint)linepat[patIndex]);
                             // Pattern steps that scale below one pixel are raised to 1 so the loop
                             // still moves forward.
-                            if (work == 0) work = 1;
+                            if (step == 0) step = 1;
                             if (bContinuousLine == true) draw = true;
                         }
                     }
-                    else work -= len;
+                    else step -= len;
                 }
             }
             pen.Dispose();
