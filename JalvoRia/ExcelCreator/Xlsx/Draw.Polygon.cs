@@ -58,15 +58,15 @@ namespace JalvoRia.ExcelCreator.Xlsx
 
 				Bitmap bitmap = null;
 				bool isTexture = false;
-				int x;
+				int patternIndex;
 				if ((style & 0x00003F00) >> 8 != 0)
 				{
 					isTexture = false;
-					x = (int)(((int)style & 0x00003F00) >> 8) - 1;
+					patternIndex = (((int)style & 0x00003F00) >> 8) - 1;
 					// Consecutive indexes step by six in the resource number, so 0–7 map to
 					// line01, line07 … line43 and 8 maps to line02. An index past 47 leaves bitmap
 					// null, and no fill is drawn.
-					switch (x)
+					switch (patternIndex)
 					{
 						case 0: bitmap = Resources.line01; break;
 						case 1: bitmap = Resources.line07; break;
@@ -121,9 +121,9 @@ namespace JalvoRia.ExcelCreator.Xlsx
 				else
 				{
 					isTexture = true;
-					x = (int)(((int)style & 0x0007C000) >> 14) - 1;
+					patternIndex = (((int)style & 0x0007C000) >> 14) - 1;
 					// An index past 23 leaves bitmap null, and no fill is drawn.
-					switch (x)
+					switch (patternIndex)
 					{
 						case 0: bitmap = Resources.texture01; break;
 						case 1: bitmap = Resources.texture02; break;
