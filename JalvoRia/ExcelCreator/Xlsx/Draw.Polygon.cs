@@ -182,15 +182,15 @@ namespace JalvoRia.ExcelCreator.Xlsx
 				// sizes.
 				rc.Width -= rc.X;
 				rc.Height -= rc.Y;
-				Pen blackPen = new Pen(foreColor);
+				Pen hatchPen = new Pen(foreColor);
 				// Running to twice the longer side lets the diagonal lines sweep the whole
 				// bounding box. The clip trims everything outside the polygon.
 				for (i = 0; i < Math.Max(rc.Width, rc.Height) * 2; i+= 2)
 				{
-					graphics.DrawLine(blackPen, rc.X + i, rc.Y, rc.X + 1, rc.Y + i - 1);
+					graphics.DrawLine(hatchPen, rc.X + i, rc.Y, rc.X + 1, rc.Y + i - 1);
 				}
 				graphics.ResetClip(regionOld, System.Drawing.Drawing2D.CombineMode.Replace);
-				blackPen.Dispose();
+				hatchPen.Dispose();
 				path.Dispose();
 				regionPolygon.Dispose();
 				regionOld.Dispose();
