@@ -226,9 +226,9 @@ namespace JalvoRia.ExcelCreator.Xlsx
 
 		private TextureBrush CreateBrush(Bitmap bitmap, int brushZoom, Color foreColor, Color backColor)
 		{
-			Bitmap bitmap2 = CreateBitmap(bitmap, brushZoom, foreColor, backColor, graphics.Graphics.DpiX, graphics.Graphics.DpiY);
-			TextureBrush brush = new TextureBrush(bitmap2);
-			bitmap2.Dispose();
+			Bitmap patternBitmap = CreateBitmap(bitmap, brushZoom, foreColor, backColor, graphics.Graphics.DpiX, graphics.Graphics.DpiY);
+			TextureBrush brush = new TextureBrush(patternBitmap);
+			patternBitmap.Dispose();
 			return brush;
 		}
 
@@ -255,8 +255,8 @@ namespace JalvoRia.ExcelCreator.Xlsx
 			}
 
 			// 元データビットマップ作成
-			float border = bitmap.Size.Height;
-			float mp = bitmap.Size.Width;
+			float tileHeight = bitmap.Size.Height;
+			float tileWidth = bitmap.Size.Width;
 
 			float ax = dpiX;
 			float ay = dpiY;
@@ -265,17 +265,17 @@ namespace JalvoRia.ExcelCreator.Xlsx
 			// The tile is repeated onto a canvas four times its size, and the later source
 			// rectangle starts 4 scaled pixels in. At 96 dpi an 8×8 tile fills 32×32, and the crop
 			// takes the 8×8 area at (4,4).
-			Bitmap bmpOut2 = new Bitmap((int)(mp * 4), (int)(border * 4));
-			Graphics gr1 = Graphics.FromImage(bmpOut2);
-			TextureBrush brush2 = new TextureBrush(bmp);
-			gr1.FillRectangle(brush2, 0, 0, (int)(mp * 4 * ax / 96), (int)(border * 4 * ay / 96));
-			gr1.Dispose();
-			brush2.Dispose();
+			Bitmap bmpTiled = new Bitmap((int)(tileWidth * 4), (int)(tileHeight * 4));
+			Graphics grTiled = Graphics.FromImage(bmpTiled);
+			TextureBrush tileBrush = new TextureBrush(bmp);
+			grTiled.FillRectangle(tileBrush, 0, 0, (int)(tileWidth * 4 * ax / 96), (int)(tileHeight * 4 * ay / 96));
+			grTiled.Dispose();
+			tileBrush.Dispose();
 			bmp.Dispose();
-			bmp = new Bitmap(bmpOut2, (int)(mp * 4 * ax / 96), (int)(border * 4 * ay / 96));
-			bmpOut2.Dispose();
-			float h = border * ax / 96 * brushZoom;
-			float w = mp * ay / 96 * brushZoom;
+			bmp = new Bitmap(bmpTiled, (int)(tileWidth * 4 * ax / 96), (int)(tileHeight * 4 * ay / 96));
+			bmpTiled.Dispose();
+			float h = tileHeight * ax / 96 * brushZoom;
+			float w = tileWidth * ay / 96 * brushZoom;
 
 			// 作成用ビットマップ
 			Bitmap bmpOut = new Bitmap((int)(w * ax / 96), (int)(h * ay / 96));
@@ -284,7 +284,7 @@ namespace JalvoRia.ExcelCreator.Xlsx
 			gr.Clear(foreColor);
 			gr.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 			gr.DrawImage(bmp, new RectangleF(0, 0, w * ax / 96, h * ay / 96),
-				new RectangleF(4 * ax / 96, 4 * ay / 96, mp * ax / 96, border * ay / 96), GraphicsUnit.Pixel);
+				new RectangleF(4 * ax / 96, 4 * ay / 96, tileWidth * ax / 96, tileHeight * ay / 96), GraphicsUnit.Pixel);
 			gr.Dispose();
 			bmp.Dispose();
 
