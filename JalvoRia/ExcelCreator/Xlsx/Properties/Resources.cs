@@ -4,7 +4,7 @@ using System.IO;
 namespace JalvoRia.ExcelCreator.Xlsx.Properties
 {
     /// <summary>
-    /// 線と模様のパターン画像 (1 bpp)。元の画像は無いので、どれも白一色 8×8 の代わり (Resources/blank.bmp、
+    /// 線と模様のパターン画像 (1 bpp)。どれも白一色 8×8 の代わり (Properties/blank.bmp、
     /// 埋め込みリソース) を返す: 色を入れ替えると背景色一色になる。呼ぶたびに新しい Bitmap を返す。
     /// </summary>
     internal static class Resources
