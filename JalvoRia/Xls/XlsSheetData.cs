@@ -1,11 +1,7 @@
 using System;
 using System.Data;
 using System.Text;
-#if WindowsCE && PocketExcelCreator
-using JalvoRia.PocketXlsShared;
-#else
 using JalvoRia.XlsShared;
-#endif
 namespace JalvoRia.Xls
 {
 	internal partial class XlsSheetData : XlsDisposable
