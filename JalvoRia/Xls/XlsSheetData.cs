@@ -31,18 +31,18 @@ namespace JalvoRia.Xls
 			byte[] bytes = null;
 			byte[] result = null;
 			index = -1;
-			ushort xf = 0;
-			ushort xl = 0;
+			ushort row = 0;
+			ushort col = 0;
 			data.Top(0, y);
 			for(XlsListNode node = data.GetNode(); node != null; node = node.nextNode)
 				{
 					id = node.id;
 					len = node.len;
 					bytes = node.data;
-					xf = XlsBitConverter.ToUInt16(bytes, 0);
-					if (xf < y)
+					row = XlsBitConverter.ToUInt16(bytes, 0);
+					if (row < y)
 						continue;
-					else if (xf > y)
+					else if (row > y)
 						break;
 					switch (id)
 					{
@@ -52,16 +52,16 @@ namespace JalvoRia.Xls
 						case (int)BIFFRECORDTYPE.LABELSST:
 						case (int)BIFFRECORDTYPE.FORMULA:
 						case (int)BIFFRECORDTYPE.NUMBER:
-							xl = XlsBitConverter.ToUInt16(bytes, 2);
-							if (xf != y || xl != x)
+							col = XlsBitConverter.ToUInt16(bytes, 2);
+							if (row != y || col != x)
 								continue;
 							result = bytes;
 							index = 4;
 							continue;
 						case (int)BIFFRECORDTYPE.MULBLANK:
-							xl = XlsBitConverter.ToUInt16(bytes, 2);
+							col = XlsBitConverter.ToUInt16(bytes, 2);
 							short colCount = (short)((len - 6) / 2);
-							short b = (short)xl;
+							short b = (short)col;
 							short e = (short)(colCount + b);
 							if (x >= b && x < e)
 							{
@@ -71,16 +71,16 @@ namespace JalvoRia.Xls
 							}
 							continue;
 						case (int)BIFFRECORDTYPE.MULRK:
-							if ((xf == y) && (id == (int)BIFFRECORDTYPE.MULRK))
+							if ((row == y) && (id == (int)BIFFRECORDTYPE.MULRK))
 							{
-								xl = XlsBitConverter.ToUInt16(bytes, 2);
+								col = XlsBitConverter.ToUInt16(bytes, 2);
 								short reccnt = (short)((len - 6) / 6);
-								short a = (short)xl;
-								short d = (short)(reccnt + a);
-								if (x >= a && x < d)
+								short rkFirst = (short)col;
+								short rkEnd = (short)(reccnt + rkFirst);
+								if (x >= rkFirst && x < rkEnd)
 								{
-									short s = (short)(x - a);
-									index = (6 * s) + 4;
+									short rkOffset = (short)(x - rkFirst);
+									index = (6 * rkOffset) + 4;
 									result = bytes;
 								}
 							}
@@ -137,7 +137,7 @@ namespace JalvoRia.Xls
 
 		internal int GetStandWidth()
 		{
-			short offset = -1;
+			short id = -1;
 			short len = -1;
 			short colWidth;
 			int no = xlsBookData.GetStartPos(xlsBookData.currentSheetNo);
@@ -146,16 +146,16 @@ namespace JalvoRia.Xls
 			{
 				xlsBookData.baseXlsStorage.Seek(no);
 
-				while (xlsBookData.baseXlsStorage.ReadRecord(ref offset, ref len) == 0)
+				while (xlsBookData.baseXlsStorage.ReadRecord(ref id, ref len) == 0)
 				{
-					if (offset == (int)BIFFRECORDTYPE.EOF)
+					if (id == (int)BIFFRECORDTYPE.EOF)
 						return colWidth;
-					else if (offset == (int)BIFFRECORDTYPE.INDEX)
+					else if (id == (int)BIFFRECORDTYPE.INDEX)
 					{
 						no = XlsBitConverter.ToInt32(xlsBookData.baseXlsStorage.buffer, 12);
 						break;
 					}
-					else if (offset == (int)BIFFRECORDTYPE.STANDARDWIDTH)
+					else if (id == (int)BIFFRECORDTYPE.STANDARDWIDTH)
 					{
 						colWidth = XlsBitConverter.ToInt16(xlsBookData.baseXlsStorage.buffer, 0);
 						return colWidth;
