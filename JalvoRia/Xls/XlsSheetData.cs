@@ -300,7 +300,7 @@ namespace JalvoRia.Xls
 			{
 				temp = sy; sy = ey; ey = temp;
 			}
-			int x, y;
+			int x, dx;
 			// area 拡張
 			int psx = sy << 8 | sx;
 			int pex = ey << 8 | ex;
@@ -308,12 +308,12 @@ namespace JalvoRia.Xls
 			short len = -1;
 			byte[] b = null;
 			byte[] exist = new byte[8192];
-			ushort r = 0;
+			ushort row = 0;
 			data.Top();
 			for (XlsListNode node = data.GetNode(); node != null; node = node.nextNode)
 			{
-				r = XlsBitConverter.ToUInt16(node.data, 0);
-				exist[r >> 3] |= (byte)(1 << (r & 7));
+				row = XlsBitConverter.ToUInt16(node.data, 0);
+				exist[row >> 3] |= (byte)(1 << (row & 7));
 			}
 			int counter = ex - sx + 1;
 			int reccnt = counter * 2;
@@ -321,7 +321,7 @@ namespace JalvoRia.Xls
 			CELLATTR blankCell = xlsBookData.GetXfPtr(0xF);
 			short fMergeCell = cell.fMergeCell;
 			cell.fMergeCell = 0;
-			short xx = (short)xlsBookData.GetXfor(ref blankCell, ref cell, isOr);
+			short blankXfNo = (short)xlsBookData.GetXfor(ref blankCell, ref cell, isOr);
 			if (fMergeCell == 1)
 			{
 				if (sx != ex || sy != ey)
@@ -340,19 +340,19 @@ namespace JalvoRia.Xls
 			mulBlank.rgixfe = new short[counter + 1];
             for (; sy <= ey; sy++)
 			{
-				for (y = 0; y < counter; y++)
+				for (dx = 0; dx < counter; dx++)
 				{
-					int itemIndex = GetXfno(15, sx + y, sy);
+					int itemIndex = GetXfno(15, sx + dx, sy);
 					CELLATTR xfAttr = xlsBookData.GetXfPtr(itemIndex);
 					int newXfNo = xlsBookData.GetXfor(ref xfAttr, ref cell, isOr);
-					mulBlank.rgixfe[y] = (short)newXfNo;
+					mulBlank.rgixfe[dx] = (short)newXfNo;
 				}
 				mulBlank.rw = (ushort)sy;
 				mulBlank.colFirst = (ushort)sx;
 				mulBlank.rgixfe[counter] = (short)ex;
 				int offset = sy >> 3;
-				int adjust = 1 << (sy & 0x07);
-				if ((exist[offset] & adjust) == 0)
+				int bit = 1 << (sy & 0x07);
+				if ((exist[offset] & bit) == 0)
 				{
 					if (sx == ex)
 					{
@@ -366,17 +366,17 @@ namespace JalvoRia.Xls
 					}
                     continue;
 				}
-				byte[][] tmpbytes = new byte[256][];
+				byte[][] colRecord = new byte[256][];
 				int[] position = new int[256];
-				BLANK row = new BLANK();
+				BLANK head = new BLANK();
                 data.Top(0, sy);
 				for(XlsListNode node = data.GetNode(); node !=null; node = node.nextNode)
 				{
 					id = node.id;
 					len = node.len;
 					b = node.data;
-					row.SetBytes(b);
-					if (row.rw == sy)
+					head.SetBytes(b);
+					if (head.rw == sy)
 					{
 						switch (id)
 						{
@@ -385,41 +385,41 @@ namespace JalvoRia.Xls
 							case (int)BIFFRECORDTYPE.LABELSST:
 							case (int)BIFFRECORDTYPE.FORMULA:
 							case (int)BIFFRECORDTYPE.NUMBER:
-								tmpbytes[row.col] = b;
+								colRecord[head.col] = b;
 								continue;
 							default:
 								break;
 						}
 					}
-					if (row.rw == sy && id == (int)BIFFRECORDTYPE.MULBLANK)
+					if (head.rw == sy && id == (int)BIFFRECORDTYPE.MULBLANK)
 					{
 						short count = (short)((len - 6) / 2);
 						for (x = 0; x < count; x++)
 						{
-							tmpbytes[row.col + x] = b;
-							position[row.col + x] = (x * 2);
+							colRecord[head.col + x] = b;
+							position[head.col + x] = (x * 2);
 						}
 						continue;
 					}
-					if (row.rw == sy && id == (int)BIFFRECORDTYPE.MULRK)
+					if (head.rw == sy && id == (int)BIFFRECORDTYPE.MULRK)
 					{
 						short count = (short)((len - 6) / 6);
 						for (x = 0; x < count; x++)
 						{
-							tmpbytes[row.col + x] = b;
-							position[row.col + x] = (x * 6);
+							colRecord[head.col + x] = b;
+							position[head.col + x] = (x * 6);
 						}
 						continue;
 					}
 				}
 				for (x = sx; x <= ex; x++)
 				{
-					if (tmpbytes[x] != null)
+					if (colRecord[x] != null)
 					{
-						short xfno = xx;
+						short xfno = blankXfNo;
 						if (isOr)
 						{
-							CELLATTR oldCell = xlsBookData.GetXfPtr(XlsBitConverter.ToInt16(tmpbytes[x], 4 + position[x]));
+							CELLATTR oldCell = xlsBookData.GetXfPtr(XlsBitConverter.ToInt16(colRecord[x], 4 + position[x]));
 							xfno = (short)xlsBookData.GetXfor(ref oldCell, ref cell, isOr);
 							if (xfno < 0)
 							{
@@ -427,34 +427,32 @@ namespace JalvoRia.Xls
 								break;
 							}
 						}
-						Array.Copy(BitConverter.GetBytes(xfno), 0, tmpbytes[x], 4 + position[x], 2);
+						Array.Copy(BitConverter.GetBytes(xfno), 0, colRecord[x], 4 + position[x], 2);
 						continue;
 					}
-					int counter2 = 0;
+					int gapCount = 0;
                     for(int i = x; i <= ex; i++)
 					{
-						if (tmpbytes[i] != null)
+						if (colRecord[i] != null)
 							break;
-						counter2++;
+						gapCount++;
 					}
 					// 隙間のセルは列 x からの書式を持つ
 					MULBLANK gap = new MULBLANK();
 					gap.rw = (ushort)sy;
 					gap.colFirst = (ushort)x;
-					gap.rgixfe = new short[counter2 + 1];
-					Array.Copy(mulBlank.rgixfe, x - sx, gap.rgixfe, 0, counter2);
-					if (counter2 == 1)
+					gap.rgixfe = new short[gapCount + 1];
+					Array.Copy(mulBlank.rgixfe, x - sx, gap.rgixfe, 0, gapCount);
+					if (gapCount == 1)
 					{
                         if (data.SortedAppend((short)BIFFRECORDTYPE.BLANK, 6, gap.GetBytes(), (ushort)sy, (short)x, (short)x, 0, 0) != 0)
                             {ey = -1;break;}
 						continue;
 					}
-					int len1 = (int)counter2;
-					int len2 = (int)(len1 * 2);
-					gap.rgixfe[len1] = (short)(x + counter2 - 1);
-                    if (data.SortedAppend((short)BIFFRECORDTYPE.MULBLANK, (short)(len2 + 6), gap.GetBytes(), (ushort)sy, (short)x, (short)(x + counter2 - 1), 0, 0) != 0)
+					gap.rgixfe[gapCount] = (short)(x + gapCount - 1);
+                    if (data.SortedAppend((short)BIFFRECORDTYPE.MULBLANK, (short)(gapCount * 2 + 6), gap.GetBytes(), (ushort)sy, (short)x, (short)(x + gapCount - 1), 0, 0) != 0)
                         {ey = -1; break;}
-					x = (int)(x + counter2 - 1);
+					x = x + gapCount - 1;
 				}
 			}
 			if (sy <= ey || ey < 0)
