@@ -551,25 +551,24 @@ namespace JalvoRia.Xls
 			if (xp < sPoint.value) { sPoint.value = xp; isOr = 0; }
 			if (xp > ePoint.value) { ePoint.value = xp; isOr = 0; p = 1; }
 
-			int ret1;
 			BLANK revCell = new BLANK(bytes);
 			if (isOr == 0 || attrReset != 0)
 			{
-				revCell.ixfe = (short)GetXfno((int)revCell.ixfe, x, y);
+				revCell.ixfe = (short)GetXfno(revCell.ixfe, x, y);
 				revCell.Update();
 				
-				ret1 = data.SortedAppend((short)id, (short)len, bytes, (ushort)y, (short)x, (short)x, p, (short)dlen);
-				if (ret1 == 0) { return ((int)XlsErr.F_NOERROR); }
+				ret = data.SortedAppend((short)id, (short)len, bytes, (ushort)y, (short)x, (short)x, p, (short)dlen);
+				if (ret == 0) { return ((int)XlsErr.F_NOERROR); }
 				else { return (int)XlsErr.E_NOMEMERR; }
 			}
 			int index = -1;
 			byte[] b = GetXfAddr(x, y, ref index);
-			if (revCell.ixfe != 15 && index >= 0 && (int)revCell.ixfe != XlsBitConverter.ToInt16(b, index))
+			if (revCell.ixfe != 15 && index >= 0 && revCell.ixfe != XlsBitConverter.ToInt16(b, index))
 			{
 				short newXfIndex = revCell.ixfe;
 				CELLATTR newAttr = xlsBookData.GetXfPtr(newXfIndex);
 				CELLATTR oldAttr = xlsBookData.GetXfPtr(XlsBitConverter.ToInt16(b, index));
-				newXfIndex = (short)xlsBookData.GetXfor(ref oldAttr, ref newAttr, isOr != 0 ? true : false);
+				newXfIndex = (short)xlsBookData.GetXfor(ref oldAttr, ref newAttr, isOr != 0);
 				if (newXfIndex < 0) return newXfIndex;
 				revCell.ixfe = newXfIndex;
 			}
@@ -581,8 +580,8 @@ namespace JalvoRia.Xls
 			revCell.ixfe = (short)GetXfno(revCell.ixfe, x, y);
 			revCell.Update();
 
-			ret1 = data.SortedAppend((short)id, (short)len, bytes, (ushort)y, (short)x, (short)x, p, (short)dlen);
-			if (ret1 == 0) { return ((int)XlsErr.F_NOERROR); }
+			ret = data.SortedAppend((short)id, (short)len, bytes, (ushort)y, (short)x, (short)x, p, (short)dlen);
+			if (ret == 0) { return ((int)XlsErr.F_NOERROR); }
 			else { return (int)XlsErr.E_NOMEMERR; }
 		}
 
@@ -591,11 +590,8 @@ namespace JalvoRia.Xls
 		/// </summary>
 		private bool IsTxoVarName(byte[] bytes, int len)
 		{
-			int type = xlsBookData.GetInsertMode();
-			if ((type & 2) != 0) return false;
-			BiffString word = new BiffString();
-			string tmp = XlsShared.GetUniString(bytes, 0, 1);
-			return xlsBookData.IsKeyword(tmp.Trim());
+			if ((xlsBookData.GetInsertMode() & 2) != 0) return false;
+			return xlsBookData.IsKeyword(XlsShared.GetUniString(bytes, 0, 1).Trim());
 		}
 
         /// <summary>
