@@ -18,8 +18,7 @@ namespace JalvoRia.Xls
 
 			int pitch = (int)((fontPoint + 1) * 2.0 / 3);
 			int p = (int)(fontPoint - 6);
-			int tmp = p % 6;
-			int adjCol = p / 6 * 2 + tmpCol[tmp];
+			int adjCol = p / 6 * 2 + tmpCol[p % 6];
 
 			return (ushort)((width / 100.0 * 256) + 255.0 - 256 * adjCol / pitch);
 		}
@@ -244,14 +243,14 @@ namespace JalvoRia.Xls
 			ret = CheckPoint(sx, sy);
 			if (ret != (int)XlsErr.F_NOERROR) return ret;
 			int index;
-			int p = 1;
+			int inRange = 1;
 			int sp = sy << 8 | sx;
-			if (sp < sPoint.value) { sPoint.value = sp; p = 0; }
-			if (sp > ePoint.value) { ePoint.value = sp; p = 0; }
+			if (sp < sPoint.value) { sPoint.value = sp; inRange = 0; }
+			if (sp > ePoint.value) { ePoint.value = sp; inRange = 0; }
 
 			index = -1;
 			byte[] b = null;
-			if (p != 0)
+			if (inRange != 0)
 			{
 				b = GetXfAddr(sx, sy, ref index);
 			}
