@@ -158,13 +158,6 @@ namespace JalvoRia.Xls
 	}
 
 	/// <summary>
-	/// BIFF8 の Unicode 文字列
-	/// </summary>
-	internal class BiffString
-	{
-	}
-
-	/// <summary>
 	/// シート上の位置 (行 &lt;&lt; 8 | 列)
 	/// </summary>
 	internal class XlsPoint
