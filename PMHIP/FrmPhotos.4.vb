@@ -1,5 +1,3 @@
-Imports ExcelCreator
-
 Partial Public Class FrmPhotos
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,3 @@
-Imports ExcelCreator
 Partial Public Class FrmPhotos
     Inherits Form
 
