@@ -279,7 +279,7 @@ Partial Public Class FrmPhotos
         Try
             ' Turns the selected cells into whole selected rows; with nothing selected this
             ' throws, and the message is shown.
-            SelectedCellToSlectedRow(GrdvPhoto)
+            SelectedCellToSelectedRow(GrdvPhoto)
 
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, btnMoveUp.Text)
@@ -336,7 +336,7 @@ Partial Public Class FrmPhotos
         Dim mRowIndex As Integer = GrdvPhoto.FirstDisplayedScrollingRowIndex
 
         Try
-            SelectedCellToSlectedRow(GrdvPhoto)
+            SelectedCellToSelectedRow(GrdvPhoto)
 
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, btnMoveDown.Text)
@@ -392,7 +392,7 @@ Partial Public Class FrmPhotos
 
     End Sub
 
-    Private Sub SelectedCellToSlectedRow(ByVal pDgv As DataGridView)
+    Private Sub SelectedCellToSelectedRow(ByVal pDgv As DataGridView)
 
         If pDgv.SelectedCells.Count = 0 Then
             Throw New Exception("対象とするセル、又は行が選択されていません。")

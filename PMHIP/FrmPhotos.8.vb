@@ -145,7 +145,7 @@ Partial Public Class FrmPhotos
     Private Sub 削除ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 削除ToolStripMenuItem.Click
 
         Try
-            SelectedCellToSlectedRow(GrdvPhoto)
+            SelectedCellToSelectedRow(GrdvPhoto)
 
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, 削除ToolStripMenuItem.Text)
