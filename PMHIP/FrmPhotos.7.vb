@@ -111,7 +111,7 @@ Partial Public Class FrmPhotos
 
     Private Sub btnAddPhoto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddPhoto.Click
         Dim mFilesAdd As List(Of String) = Nothing
-        Dim msFlier As String = "写真ファイル|*.jpg;*.jpeg"
+        Dim msFilter As String = "写真ファイル|*.jpg;*.jpeg"
 
         Dim msBaseName As String = String.Empty
         Dim msRootFolder As String = String.Empty
@@ -125,7 +125,7 @@ Partial Public Class FrmPhotos
         End If
 
         ' A cancelled dialog returns Nothing, so no folder is created and no rows are added.
-        mFilesAdd = SelectFile(True, msFlier, msBaseName, msRootFolder)
+        mFilesAdd = SelectFile(True, msFilter, msBaseName, msRootFolder)
         If mFilesAdd IsNot Nothing Then
             '追加ファイルの移動先フォルダが存在しない場合
             If Not IO.Directory.Exists(Path & "\" & "UserAddPhotos") Then
