@@ -19,18 +19,18 @@ Partial Public Class FrmPhotos
 
             ' A row counts only when column 2 holds exactly the text "✓". Any other content,
             ' including an empty cell, leaves the row out entirely.
-            If DgvR.Cells(2).Value = "✓" Then
+            If DgvR.Cells(eCol.選択).Value = "✓" Then
 
                 ' CheckState is combined for every form and building part. After all rows it holds
                 ' the highest column 8 value among the ticked visible rows.
-                Ph.CheckState = SelectMax(Ph.CheckState, DgvR.Cells(8).Value)
+                Ph.CheckState = SelectMax(Ph.CheckState, DgvR.Cells(eCol.CheckState).Value)
                 ' Each direction flag ends up set if any ticked row has it set. CBool turns an
                 ' empty cell into False, but a text value it cannot convert raises an exception
                 ' and stops the whole merge.
-                Ph.Check_e = Ph.Check_e Or CBool(DgvR.Cells(9).Value)
-                Ph.Check_w = Ph.Check_w Or CBool(DgvR.Cells(10).Value)
-                Ph.Check_s = Ph.Check_s Or CBool(DgvR.Cells(11).Value)
-                Ph.Check_n = Ph.Check_n Or CBool(DgvR.Cells(12).Value)
+                Ph.Check_e = Ph.Check_e Or CBool(DgvR.Cells(eCol.Check_e).Value)
+                Ph.Check_w = Ph.Check_w Or CBool(DgvR.Cells(eCol.Check_w).Value)
+                Ph.Check_s = Ph.Check_s Or CBool(DgvR.Cells(eCol.Check_s).Value)
+                Ph.Check_n = Ph.Check_n Or CBool(DgvR.Cells(eCol.Check_n).Value)
 
                 ' The merge rule depends on the form, so the same building part can be merged
                 ' differently under A and B. For example, foundation item 1 unions Check_1 under A
@@ -52,67 +52,67 @@ Partial Public Class FrmPhotos
                                 ' for every row.
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = SelectMax(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = SelectMax(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 5
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【 ２ 】 床(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
                                         ' Unlike every other branch, this one combines two fields
                                         ' in one call and assigns no result back. The Check_2 and
                                         ' column 14 pair is passed ahead of the Check_1 and column
                                         ' 13 pair, which is the reverse of column order. Keep that
                                         ' order if the call is edited.
-                                        Call SelectMax(Ph.Check_2, Ph.Check_1, DgvR.Cells(14).Value, DgvR.Cells(13).Value)
+                                        Call SelectMax(Ph.Check_2, Ph.Check_1, DgvR.Cells(eCol.Check_2).Value, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【 ３ 】 柱及び梁(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                         ' Only this building part, for items 1 and 2, reads column
                                         ' 16 into Check_4.
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
-                                        Ph.Check_4 = UnionString(Ph.Check_4, DgvR.Cells(16).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
+                                        Ph.Check_4 = UnionString(Ph.Check_4, DgvR.Cells(eCol.Check_4).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
-                                        Ph.Check_4 = UnionString(Ph.Check_4, DgvR.Cells(16).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
+                                        Ph.Check_4 = UnionString(Ph.Check_4, DgvR.Cells(eCol.Check_4).Value)
                                 End Select
 
                             Case "【 ４ 】 外壁１(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = SelectMax(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = SelectMax(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 5
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             ' This differs from the 外壁１ branch above. Item 3 merges only Check_1,
@@ -121,56 +121,56 @@ Partial Public Class FrmPhotos
                             Case "【 ４ 】 外壁２(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 5
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【 ５ 】 バルコニー(及び共用廊下)(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                 End Select
 
                             Case "【 ６ 】 内壁(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = SelectMax(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = SelectMax(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 5
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【 ７ 】 天井(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = SelectMax(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = SelectMax(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             ' All eight items merge the same way, Check_1 and Check_2 as unions of
@@ -178,84 +178,84 @@ Partial Public Class FrmPhotos
                             Case "【 ８ 】 コンクリート圧縮強度(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 5
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 6
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 7
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 8
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                 End Select
 
                             Case "【 ９ 】 鉄筋探査(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 5
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 6
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                 End Select
 
                             Case "【１０】 外壁(雨水)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【１１】 内壁(雨水)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【１２】 天井(雨水)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【１３】 屋根(雨水)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             ' Under form B the same option-piping label carries a different
@@ -264,26 +264,26 @@ Partial Public Class FrmPhotos
                             Case "【１６】 オプション設備配管【給水・給湯管】【排水管】【換気ダクト】"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 5
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【１７】 オプション給排水設備・電気設備・ガス設備"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                 End Select
                         End Select
 
@@ -294,12 +294,12 @@ Partial Public Class FrmPhotos
                             Case "【 １ 】 基礎(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 2
-                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 3
-                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     ' Items 4 and 5 have no step of their own. For these, a row
                                     ' adds only CheckState and the direction flags.
                                     Case 4
@@ -309,52 +309,52 @@ Partial Public Class FrmPhotos
                             Case "【 ２ 】 土台・床組(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                 End Select
 
                             Case "【 ３ 】 床(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 3
                                         ' Same two-field call with no assigned result as in form
                                         ' A's floor branch, again with Check_2 and column 14
                                         ' before Check_1 and column 13.
-                                        Call SelectMax(Ph.Check_2, Ph.Check_1, DgvR.Cells(14).Value, DgvR.Cells(13).Value)
+                                        Call SelectMax(Ph.Check_2, Ph.Check_1, DgvR.Cells(eCol.Check_2).Value, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【 ４ 】 柱及び梁(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
                                         ' Here the pillar-and-beam item 2 is merged through the
                                         ' two-field call, while items 1 and 3 merge the same two
                                         ' columns as separate steps.
-                                        Call SelectMax(Ph.Check_2, Ph.Check_1, DgvR.Cells(14).Value, DgvR.Cells(13).Value)
+                                        Call SelectMax(Ph.Check_2, Ph.Check_1, DgvR.Cells(eCol.Check_2).Value, DgvR.Cells(eCol.Check_1).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【 ５ 】 外壁及び軒裏(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 2
-                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     ' Items 3, 5 and 6 merge nothing beyond the common fields,
                                     ' while 1, 2 and 4 keep the highest Check_1.
                                     Case 3
                                     Case 4
-                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 5
                                     Case 6
                                 End Select
@@ -362,60 +362,60 @@ Partial Public Class FrmPhotos
                             Case "【 ６ 】 バルコニー(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = SelectMax(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【 ７ 】 内壁(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                 End Select
 
                             Case "【 ８ 】 天井(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【 ９ 】 小屋組(下屋部分を含む)(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                 End Select
 
                             Case "【１０】 蟻害・腐朽等(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【１１】 鉄筋探査(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                 End Select
 
                             Case "【１２】 コンクリート圧縮強度(構造)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = SelectMax(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                 End Select
 
                             ' Every listed item here is empty, so these rainwater parts are
@@ -440,19 +440,19 @@ Partial Public Class FrmPhotos
                             Case "【１６】 内壁(雨水)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【１７】 天井(雨水)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【１８】 小屋組(雨水)"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             ' Both roof items are empty under form B, unlike form A's roof, which
@@ -466,26 +466,26 @@ Partial Public Class FrmPhotos
                             Case "【２２】 オプション設備配管【給水・給湯管】【排水管】【換気ダクト】"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 3
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 4
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                     Case 5
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
                                 End Select
 
                             Case "【２３】 オプション給排水設備・電気設備・ガス設備"
                                 Select Case Insp
                                     Case 1
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
-                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(15).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
+                                        Ph.Check_3 = UnionString(Ph.Check_3, DgvR.Cells(eCol.Check_3).Value)
                                     Case 2
-                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(13).Value)
-                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(14).Value)
+                                        Ph.Check_1 = UnionString(Ph.Check_1, DgvR.Cells(eCol.Check_1).Value)
+                                        Ph.Check_2 = UnionString(Ph.Check_2, DgvR.Cells(eCol.Check_2).Value)
                                 End Select
                         End Select
                 End Select
