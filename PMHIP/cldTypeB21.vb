@@ -13,8 +13,8 @@ Public Class cldTypeB21
 
     '保存
     Public Overrides Sub Save(pData As Inspection)
-        Dim ef As New B21
-        With ef
+        Dim work As New B21
+        With work
             ' Select Case True takes the first checked button; with none checked the code is 0.
             Select Case True
                 Case Result1.Checked : .Result = 1      '有り
@@ -53,7 +53,7 @@ Public Class cldTypeB21
             .Bikou = Bikou.Text
         End With
 
-        pData.B21 = ef
+        pData.B21 = work
 
     End Sub
 
@@ -62,8 +62,8 @@ Public Class cldTypeB21
         ' With no saved record, the page keeps its current input.
         If pData Is Nothing OrElse pData.B21 Is Nothing Then Return
 
-        Dim ef As B21 = pData.B21
-        With ef
+        Dim work As B21 = pData.B21
+        With work
             '結果
             Select Case .Result
                 Case 1 : Result1.Checked = True     '有り
