@@ -34,7 +34,7 @@ Public Class File
     Public Shared Sub Copy(ByVal sourceFileName As String, ByVal destFileName As String, ByVal overwrite As Boolean)
         ' overwrite True maps to 0 and False to CopyFailExists (1). The If expression yields
         ' Integer, so this calls the flag overload, not itself.
-        Copy(sourceFileName, destFileName, If(overwrite, 0, 1))
+        Copy(sourceFileName, destFileName, If(overwrite, 0, CopyFailExists))
     End Sub
     Public Shared Sub Copy(ByVal sourceFileName As String, ByVal destFileName As String, ByVal flag As Integer)
         Directory.CheckInvalidPathName(sourceFileName, False)
